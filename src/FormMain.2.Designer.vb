@@ -1,0 +1,56 @@
+Partial Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ButtonLogin As Button
+    Friend WithEvents TabControlMain As TabControl
+    Friend WithEvents TabPageLogon As TabPage
+    Friend WithEvents TabPageWireless As TabPage
+    Friend WithEvents TabPageSystem As TabPage
+    Friend WithEvents StatusStripMain As StatusStrip
+    Friend WithEvents ToolStripStatusLabelStatus As ToolStripStatusLabel
+    Friend WithEvents TextBoxLoginUser As TextBox
+    Friend WithEvents TextBoxLoginIp As TextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents TextBoxLoginPassword As TextBox
+    Friend WithEvents ButtonConnect As Button
+    Friend WithEvents CheckBoxScanBackground As CheckBox
+    Friend WithEvents LabelScanBands As Label
+    Friend WithEvents ComboBoxScanBand2 As ComboBox
+    Friend WithEvents ToolStripStatusLabelState As ToolStripStatusLabel
+    Friend WithEvents DataGridViewScan As DataGridView
+    Friend WithEvents GroupBoxScan As GroupBox
+    Friend WithEvents DataGridViewConnect As DataGridView
+    Friend WithEvents GroupBoxConnect As GroupBox
+    Friend WithEvents GroupBox2 As GroupBox
+    Friend WithEvents DataGridViewSystem As DataGridView
+    Friend WithEvents ComboBoxScanBand5 As ComboBox
+    Friend WithEvents GroupBox4 As GroupBox
+    Friend WithEvents GroupBox5 As GroupBox
+    Friend WithEvents DataGridViewWirelessPassword As DataGridView
+    Friend WithEvents CheckBoxScanPublic As CheckBox
+    Friend WithEvents LabelScanCount5 As Label
+    Friend WithEvents LabelScanCount2 As Label
+    Friend WithEvents ToolTipMain As ToolTip
+    Friend WithEvents CheckBoxLoginAuto As CheckBox
+    Friend WithEvents TabPageSettings As TabPage
+    Friend WithEvents GroupBoxSettingsScan As GroupBox
+    Friend WithEvents TextBoxScanRounds As TextBox
+    Friend WithEvents Label10 As Label
+    Friend WithEvents DataGridViewScanSort As DataGridView
+    Friend WithEvents TextBoxScanDuration As TextBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents TextBoxScanForgetLast As TextBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents GroupBoxSettingsConnect As GroupBox
+    Friend WithEvents TextBoxConnectTimeout As TextBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents GroupBoxSettingsInterface As GroupBox
+    Friend WithEvents TextBoxTelnetHeight As TextBox
+    Friend WithEvents Label7 As Label
+    Friend WithEvents TextBoxTelnetWidth As TextBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label5 As Label
+End Class
