@@ -178,7 +178,7 @@ Partial Public Class FormMain
 
     Private Function ProcessDataVpn() As Boolean
         ' The MikroTik API is used when selected, and the terminal session otherwise.
-        If m_Interface = Interfaces.Mikrotik Then
+        If m_Interface = m_Interfaces.Api Then
             Return ApiGetVpn()
         End If
         Return TelnetGetVpn()
@@ -278,15 +278,6 @@ Partial Public Class FormMain
             .Rows(0).Cells(5).Value = m_VpnTxRate
         End With
     End Sub
-
-    Private Function TelnetQuote(value As String) As String
-        If IsNothing(value) Then
-            value = ""
-        End If
-        ' Backslashes are doubled first so that the backslashes added by the later replacements
-        ' are not doubled again. For example, a"b$ becomes "a\"b\$" with the outer quotes added.
-        Return """" & value.Replace("\", "\\").Replace("""", "\""").Replace("$", "\$").Replace("?", "\?") & """"
-    End Function
 
     Private Function TelnetVpnInstall() As Boolean
         Dim cmd As String

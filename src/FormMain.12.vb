@@ -62,6 +62,7 @@ Partial Public Class FormMain
     Connecting
     Dropped
     Disconnected
+    Disconnecting
 
   End Enum
   Public Delegate Sub SubNothing()
@@ -87,6 +88,55 @@ Partial Public Class FormMain
     Google
     OpenDns
     Other
+
+  End Enum
+  Private Enum m_NetworkStates
+    None
+    Disconnected
+    Connecting
+    Wlan
+    Gateway
+    Problem
+    Ping
+    Blocked
+    Internet
+
+  End Enum
+  Public Enum m_SearchStates
+    None
+    Scan
+    NextSsid
+    Process
+    Wait
+
+  End Enum
+  Private Enum m_VpnStates
+    None
+    Installed
+    Notinstalled
+    Disabled
+
+  End Enum
+  Private Enum m_VpnCommands
+    Install
+    Uninstall
+
+  End Enum
+  Private Enum m_ScanGridCols
+    Band
+    Mac
+    Bss
+    Ssid
+    Channel
+    Security
+    Signal
+    Snr
+    Hits
+    Last
+    Trys
+    Previous
+    Color
+    Time
 
   End Enum
 #End Region

@@ -176,7 +176,7 @@ Partial Public Class FormMain
 
     Private Function ProcessDataConnect() As Boolean
         If m_Debug = True Then ThreadLogMessage("Connect Status")
-        If m_Interface = m_apTypes.rest Then
+        If m_Interface = m_Interfaces.Api Then
             Return ApiGetConnect()
         Else
             Return TelnetGetConnect()
@@ -185,7 +185,7 @@ Partial Public Class FormMain
 
     Private Function ProcessDataWireless() As Boolean
         If m_Debug = True Then ThreadLogMessage("Wireless Status")
-        If m_Interface = m_apTypes.rest Then
+        If m_Interface = m_Interfaces.Api Then
             Return ApiGetWireless()
         Else
             Return TelnetGetWireless()
@@ -199,7 +199,7 @@ Partial Public Class FormMain
         m_NetworkAddress = ""
         m_NetworkAvailable = My.Computer.Network.IsAvailable
         m_NetworkGateway = ""
-        If m_Interface = m_apTypes.rest Then
+        If m_Interface = m_Interfaces.Api Then
             Return ApiGetNetwork()
         Else
             Return TelnetGetNetwork()
@@ -604,7 +604,7 @@ Partial Public Class FormMain
 
     Private Function ProcessGetDns() As Boolean
         If m_Debug = True Then ThreadLogMessage("Get Dns")
-        If m_Interface = m_apTypes.rest Then
+        If m_Interface = m_Interfaces.Api Then
             If ApiGetDns() = False Then Return False
         Else
             If TelnetGetDns() = False Then Return False
@@ -615,7 +615,7 @@ Partial Public Class FormMain
 
     Private Function ProcessGetRecommend() As Boolean
         If m_Debug = True Then ThreadLogMessage("Get Recommend")
-        If m_Interface = m_apTypes.rest Then
+        If m_Interface = m_Interfaces.Api Then
             If ApiGetRecommend() = False Then Return False
         Else
             If TelnetGetRecommend() = False Then Return False
@@ -626,7 +626,7 @@ Partial Public Class FormMain
 
     Private Function ProcessGetWlanMac() As Boolean
         If m_Debug = True Then ThreadLogMessage("Get Wireless Mac Address")
-        If m_Interface = m_apTypes.rest Then
+        If m_Interface = m_Interfaces.Api Then
             If ApiGetWlanMac() = False Then Return False
         Else
             If TelnetGetWlanMac() = False Then Return False
@@ -637,7 +637,7 @@ Partial Public Class FormMain
 
     Private Function ProcessGetTxPower() As Boolean
         If m_Debug = True Then ThreadLogMessage("Get TxPower")
-        If m_Interface = m_apTypes.rest Then
+        If m_Interface = m_Interfaces.Api Then
             If ApiGetTxPower() = False Then Return False
         Else
             If TelnetGetTxPower() = False Then Return False
@@ -647,7 +647,7 @@ Partial Public Class FormMain
     End Function
 
     Private Function ProcessGetSystemLog() As Boolean
-        If m_Interface = m_apTypes.rest Then
+        If m_Interface = m_Interfaces.Api Then
             If ApiGetSystemLog() = False Then Return False
         Else
             If TelnetGetSystemLog() = False Then Return False
@@ -657,7 +657,7 @@ Partial Public Class FormMain
 
     Private Function ProcessGetSystemVersion() As Boolean
         If m_Debug = True Then ThreadLogMessage("Get System Version")
-        If m_Interface = m_apTypes.rest Then
+        If m_Interface = m_Interfaces.Api Then
             If ApiGetSystemVersion() = False Then Return False
         Else
             If TelnetGetSystemVersion() = False Then Return False
@@ -685,7 +685,7 @@ Partial Public Class FormMain
         ' Stored before the write. The re-read at 616 replaces it with whatever the device
         ' reports.
         m_DnsServer = m_CommandDnsServer
-        If m_Interface = m_apTypes.rest Then
+        If m_Interface = m_Interfaces.Api Then
             If ApiSetDns() = False Then Return False
         Else
             If TelnetSetDns() = False Then Return False

@@ -48,7 +48,7 @@ Partial Public Class FormMain
     Private Function ProcessSetSecurityProfile(password As String) As Boolean
         If m_Debug Then ThreadLogMessage("Set Security Profile")
         Select Case m_Interface
-            Case m_InterfaceTypes.Api : Return ApiSetSecurityProfile(password)
+            Case m_Interfaces.Api : Return ApiSetSecurityProfile(password)
             Case Else : Return TelnetSetSecurityProfile(password)
         End Select
     End Function
@@ -59,7 +59,7 @@ Partial Public Class FormMain
     Private Function ProcessSetConnectList(mac As String, ssid As String) As Boolean
         If m_Debug Then ThreadLogMessage("Set Connect List, Mac = " & mac)
         Select Case m_Interface
-            Case m_InterfaceTypes.Api : Return ApiSetConnectList(mac, ssid)
+            Case m_Interfaces.Api : Return ApiSetConnectList(mac, ssid)
             Case Else : Return TelnetSetConnectList(mac, ssid)
         End Select
     End Function
@@ -71,7 +71,7 @@ Partial Public Class FormMain
     Private Function ProcessSetValue(name As String, value As String, setError As Boolean) As Boolean
         If m_Debug Then ThreadLogMessage("Set Value, " & name & " = " & value)
         Select Case m_Interface
-            Case m_InterfaceTypes.Api : Return ApiSetValue(name, value, setError)
+            Case m_Interfaces.Api : Return ApiSetValue(name, value, setError)
             Case Else : Return TelnetSetValue(name, value, setError)
         End Select
     End Function
@@ -82,13 +82,13 @@ Partial Public Class FormMain
     ' ============================================================
     Private Function ProcessVpnInstall() As Boolean
         Select Case m_Interface
-            Case m_InterfaceTypes.Api : Return ApiVpnInstall()
+            Case m_Interfaces.Api : Return ApiVpnInstall()
             Case Else : Return TelnetVpnInstall()
         End Select
     End Function
     Private Function ProcessVpnUninstall() As Boolean
         Select Case m_Interface
-            Case m_InterfaceTypes.Api : Return ApiVpnUninstall()
+            Case m_Interfaces.Api : Return ApiVpnUninstall()
             Case Else : Return TelnetVpnUninstall()
         End Select
     End Function
@@ -137,7 +137,7 @@ Partial Public Class FormMain
     Private Function ProcessDataSystem() As Boolean
         If m_Debug Then ThreadLogMessage("System  Health")
         Select Case m_Interface
-            Case m_InterfaceTypes.Api : Return ApiGetSystemHealth()
+            Case m_Interfaces.Api : Return ApiGetSystemHealth()
             Case Else : Return TelnetGetSystemHealth()
         End Select
     End Function
@@ -292,7 +292,7 @@ Partial Public Class FormMain
         ThreadSetStatusTimer("Scanning " & m_ConnectBand, m_Debug)
         If m_Search = True AndAlso m_SearchDebug = True Then ThreadSearchMessage("Scanning - " & m_ConnectBand)
         Select Case m_Interface
-            Case m_InterfaceTypes.Api : result = ApiGetScan()
+            Case m_Interfaces.Api : result = ApiGetScan()
             Case Else : result = TelnetGetScan()
         End Select
         ' Clearing the status with timer False also stops the scan counter started above.
