@@ -1,0 +1,71 @@
+Imports System.IO
+Imports System.Threading
+
+''' <summary>
+''' Runs the program's main form, its default instance, on a UI thread of its own as the program
+''' does, and lets a test read and click its controls on that thread.
+''' </summary>
+Public Class FormRunner
+    Implements IDisposable
+
+    Public Form As MikroTikAid.FormMain
+    Private m_Thread As Thread
+
+    Public Shared ReadOnly Property SettingsFile As String
+        Get
+            Return Path.Combine(Path.GetDirectoryName(GetType(MikroTikAid.FormMain).Assembly.Location), "MikroTikAid.ini")
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Writes the settings file the form recalls at start, with the router at this machine.
+    ''' </summary>
+    Public Shared Sub WriteSettings(ip As String, autoLogin As Boolean, ParamArray lines() As String)
+        Dim text As New List(Of String) From {"[Logon]", "Ip=" & ip, "Auto=" & autoLogin.ToString}
+        text.AddRange(lines)
+        File.WriteAllLines(SettingsFile, text)
+    End Sub
+
+    Public Sub New()
+        m_Thread = New Thread(Sub()
+                                  Form = MikroTikAid.My.MyProject.Forms.FormMain
+                                  Application.Run(Form)
+                              End Sub)
+        m_Thread.SetApartmentState(ApartmentState.STA)
+        m_Thread.IsBackground = True
+        m_Thread.Start()
+        Dim deadline As Date = Now.AddSeconds(20)
+        While (Form Is Nothing OrElse Not Form.IsHandleCreated) And Now < deadline
+            Thread.Sleep(50)
+        End While
+    End Sub
+
+    Public Function OnUi(Of T)(read As Func(Of T)) As T
+        Return CType(Form.Invoke(read), T)
+    End Function
+
+    Public Sub OnUi(action As Action)
+        Form.Invoke(action)
+    End Sub
+
+    ''' <summary>
+    ''' Waits until the condition, read on the UI thread, holds; False when it did not in time.
+    ''' </summary>
+    Public Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 30) As Boolean
+        Dim deadline As Date = Now.AddSeconds(seconds)
+        Do
+            If OnUi(condition) Then Return True
+            If Now > deadline Then Return False
+            Thread.Sleep(100)
+        Loop
+    End Function
+
+    Public Function LogText() As String
+        Return OnUi(Function() String.Join(vbLf, Form.ListBoxDebug.Items.Cast(Of Object).Select(Function(item) item.ToString)))
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Form IsNot Nothing AndAlso Form.IsHandleCreated Then OnUi(Sub() Form.Close())
+        m_Thread.Join(20000)
+    End Sub
+End Class
