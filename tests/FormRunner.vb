@@ -60,6 +60,40 @@ Public Class FormRunner
         Loop
     End Function
 
+    ''' <summary>
+    ''' Waits for a message box, clicks its button and gives its caption; Nothing when none came.
+    ''' </summary>
+    Public Function AnswerMessageBox(button As String, Optional seconds As Integer = 30) As String
+        Dim deadline As Date = Now.AddSeconds(seconds)
+        Do
+            For Each open As Form In Application.OpenForms.Cast(Of Form).ToList
+                If TypeOf open Is MikroTikAid.FormMain OrElse TypeOf open Is MikroTikAid.FormSearchDialog Then Continue For
+                Dim caption As String = ""
+                open.Invoke(Sub()
+                                caption = open.Text
+                                open.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
+                            End Sub)
+                Return caption
+            Next
+            If Now > deadline Then Return Nothing
+            Thread.Sleep(100)
+        Loop
+    End Function
+
+    ''' <summary>
+    ''' Shows the tab that holds the button, as a user would, and clicks it.
+    ''' </summary>
+    Public Sub Click(button As Button)
+        OnUi(Sub()
+                 Dim page As Control = button.Parent
+                 While page IsNot Nothing AndAlso Not TypeOf page Is TabPage
+                     page = page.Parent
+                 End While
+                 If page IsNot Nothing Then Form.TabControlMain.SelectedTab = CType(page, TabPage)
+                 button.PerformClick()
+             End Sub)
+    End Sub
+
     Public Function LogText() As String
         Return OnUi(Function() String.Join(vbLf, Form.ListBoxDebug.Items.Cast(Of Object).Select(Function(item) item.ToString)))
     End Function
