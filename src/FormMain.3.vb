@@ -171,6 +171,7 @@ Partial Public Class FormMain
         m_ScanDataMutex = New Mutex
         If Not CheckInteger(TextBoxScanDuration, m_ScanDuration, False) Then Return False
         If Not CheckInteger(TextBoxScanForgetLast, m_ScanForgetLast, False) Then Return False
+        If Not CheckInteger(TextBoxScanRounds, m_ScanRounds, False) Then Return False
         m_ScanPublic = CheckBoxScanPublic.Checked
         If Not CheckNotNothing(DataGridViewScanSort, False) Then Return False
         m_ScanSortMutex = New Mutex

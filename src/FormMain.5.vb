@@ -190,6 +190,7 @@ Partial Public Class FormMain
 
         commands = New List(Of String)
         commands.Add("/interface/monitor-traffic")
+        commands.Add("=interface=wlan1")
         ' once=yes returns a single sample. Only the first data reply is read.
         commands.Add("=once=yes")
         command = ApiSend(commands)

@@ -523,7 +523,7 @@ Partial Class FormMain
         Me.ComboBoxConnectSortOrder.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.ComboBoxConnectSortOrder.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ComboBoxConnectSortOrder.FormattingEnabled = True
-        Me.ComboBoxConnectSortOrder.Items.AddRange(New Object() {"Signal", "Ssid", "Channel"})
+        Me.ComboBoxConnectSortOrder.Items.AddRange(New Object() {"Signal", "Ssid", "Channel", "Settings"})
         Me.ComboBoxConnectSortOrder.Location = New System.Drawing.Point(564, 38)
         Me.ComboBoxConnectSortOrder.Margin = New System.Windows.Forms.Padding(2, 2, 2, 2)
         Me.ComboBoxConnectSortOrder.Name = "ComboBoxConnectSortOrder"
@@ -2744,7 +2744,7 @@ Partial Class FormMain
         '
         Me.ComboBoxScanSortOrder.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ComboBoxScanSortOrder.FormattingEnabled = True
-        Me.ComboBoxScanSortOrder.Items.AddRange(New Object() {"Signal", "Ssid", "Channel"})
+        Me.ComboBoxScanSortOrder.Items.AddRange(New Object() {"Signal", "Ssid", "Channel", "Settings"})
         Me.ComboBoxScanSortOrder.Location = New System.Drawing.Point(145, 90)
         Me.ComboBoxScanSortOrder.Name = "ComboBoxScanSortOrder"
         Me.ComboBoxScanSortOrder.Size = New System.Drawing.Size(81, 21)

@@ -94,7 +94,10 @@ Public Class ConsoleSession
         If verb <> "print" Or menu = "ip dns" Or menu = "system health" Or menu = "interface wireless security-profiles" Then
             Dim width As Integer = reply.Items(0).Keys.Max(Function(key) key.Length)
             For Each pair As KeyValuePair(Of String, String) In reply.Items(0)
-                If pair.Key <> ".id" Then text.Append((pair.Key & ": ").PadLeft(width + 2) & Units(pair.Key, pair.Value) & vbCrLf)
+                If pair.Key = ".id" Then Continue For
+                Dim value As String = Units(pair.Key, pair.Value)
+                If value.Contains(" ") Then value = Quote(pair.Key, value)
+                text.Append((pair.Key & ": ").PadLeft(width + 2) & value & vbCrLf)
             Next
         ElseIf menu = "system package" Then
             text.Append("Flags: X - disabled" & vbCrLf & " #   NAME                 VERSION" & vbCrLf)

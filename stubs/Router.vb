@@ -46,13 +46,14 @@ Public Class Router
     Private m_NextId As Integer = 1
     Private m_Joined As AccessPoint
     Private m_JoinedTime As Date
+    Private m_EnabledTime As Date
     Private m_Random As New Random
 
     Public Sub New(Optional version As String = "6.48.1")
         Add("interface wireless", "name=wlan1", "disabled=true", "mode=station", "band=2ghz-b/g/n", "ssid=MikroTik",
             "mac-address=6C:3B:6B:12:34:56", "channel-width=20mhz", "wireless-protocol=any", "distance=dynamic",
             "station-roaming=disabled", "tx-power-mode=default", "tx-power=17", "frequency-mode=regulatory-domain",
-            "country=etsi", "antenna-gain=0", "scan-list=default")
+            "country=etsi", "antenna-gain=0", "scan-list=default", "default-authentication=yes")
         Add("interface wireless security-profiles", "name=default", "mode=none", "authentication-types=",
             "unicast-ciphers=aes-ccm", "group-ciphers=aes-ccm", "wpa-pre-shared-key=", "wpa2-pre-shared-key=")
         Add("interface wireless connect-list")
@@ -106,38 +107,35 @@ Public Class Router
     End Sub
 
     ''' <summary>
-    ''' The access point wlan1 has joined: one on its band that is enabled, whose SSID matches (or,
-    ''' with connect-list entries, whose MAC and SSID match an entry) and whose security matches
-    ''' the default profile. Nothing when there is none.
+    ''' The access point wlan1 has joined, the strongest one that it may join, or Nothing. It must be
+    ''' on wlan1's band, with wlan1 enabled, and its security must match the default profile (no
+    ''' key and mode none, or its key with dynamic keys). One that matches a connect-list entry's
+    ''' MAC and SSID comes first; where none does, and with default-authentication, one whose SSID
+    ''' is wlan1's (an empty SSID takes any). Joining takes two seconds from enabling wlan1.
     ''' </summary>
     Public Function Joined() As AccessPoint
-        Dim found As AccessPoint = Nothing
         Dim wlan As Dictionary(Of String, String) = Wireless
         Dim profile As Dictionary(Of String, String) = Menus("interface wireless security-profiles")(0)
         Dim entries As List(Of Dictionary(Of String, String)) = Menus("interface wireless connect-list")
-        If wlan("disabled") = "true" Then
-            m_Joined = Nothing
-            Return Nothing
+        Dim usable As New List(Of AccessPoint)
+        If wlan("disabled") = "false" And Now >= m_EnabledTime.AddSeconds(2) Then
+            For Each ap As AccessPoint In Airwaves
+                If Not wlan("band").StartsWith(ap.Band) Then Continue For
+                If ap.Key = "" And profile("mode") <> "none" Then Continue For
+                If ap.Key <> "" And (profile("mode") <> "dynamic-keys" Or
+                    (profile("wpa2-pre-shared-key") <> ap.Key And profile("wpa-pre-shared-key") <> ap.Key)) Then Continue For
+                usable.Add(ap)
+            Next
         End If
-        For Each ap As AccessPoint In Airwaves
-            If Not wlan("band").StartsWith(ap.Band) Then Continue For
-            If entries.Count = 0 Then
-                If wlan("ssid") <> ap.Ssid Then Continue For
-            ElseIf Not entries.Exists(Function(entry) entry("mac-address").ToUpper = ap.Mac And
-                                                      (entry("ssid") = "" Or entry("ssid") = ap.Ssid)) Then
-                Continue For
-            End If
-            If ap.Key = "" Then
-                If profile("mode") <> "none" Then Continue For
-            ElseIf profile("mode") <> "dynamic-keys" Or
-                   (profile("wpa2-pre-shared-key") <> ap.Key And profile("wpa-pre-shared-key") <> ap.Key) Then
-                Continue For
-            End If
-            If found Is Nothing OrElse ap.Signal > found.Signal Then found = ap
-        Next
-        If found IsNot m_Joined Then m_JoinedTime = Now
-        m_Joined = found
-        Return found
+        Dim found As List(Of AccessPoint) = usable.FindAll(Function(ap) entries.Exists(
+            Function(entry) entry("mac-address").ToUpper = ap.Mac And (entry("ssid") = "" Or entry("ssid") = ap.Ssid)))
+        If found.Count = 0 And wlan("default-authentication") = "yes" Then
+            found = usable.FindAll(Function(ap) wlan("ssid") = "" Or wlan("ssid") = ap.Ssid)
+        End If
+        Dim best As AccessPoint = found.OrderByDescending(Function(ap) ap.Signal).FirstOrDefault
+        If best IsNot m_Joined Then m_JoinedTime = Now
+        m_Joined = best
+        Return best
     End Function
 
     ''' <summary>
@@ -226,6 +224,7 @@ Public Class Router
         For Each pair As KeyValuePair(Of String, String) In values
             Dim value As String = pair.Value
             If pair.Key = "disabled" Then value = If(value = "yes" Or value = "true", "true", "false")
+            If pair.Key = "disabled" And value = "false" And item(pair.Key) = "true" Then m_EnabledTime = Now
             item(pair.Key) = value
         Next
         Log("system,info", menu & " changed by " & User)

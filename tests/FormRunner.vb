@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
@@ -61,9 +62,10 @@ Public Class FormRunner
     End Function
 
     ''' <summary>
-    ''' Waits for a message box, clicks its button and gives its caption; Nothing when none came.
+    ''' Waits for a message box or input box, types the text given into its box, clicks its
+    ''' button and gives its caption; Nothing when none came.
     ''' </summary>
-    Public Function AnswerMessageBox(button As String, Optional seconds As Integer = 30) As String
+    Public Function AnswerMessageBox(button As String, Optional seconds As Integer = 30, Optional text As String = Nothing) As String
         Dim deadline As Date = Now.AddSeconds(seconds)
         Do
             For Each open As Form In Application.OpenForms.Cast(Of Form).ToList
@@ -71,6 +73,7 @@ Public Class FormRunner
                 Dim caption As String = ""
                 open.Invoke(Sub()
                                 caption = open.Text
+                                If text IsNot Nothing Then open.Controls.OfType(Of TextBox).First.Text = text
                                 open.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
                             End Sub)
                 Return caption
@@ -81,18 +84,48 @@ Public Class FormRunner
     End Function
 
     ''' <summary>
-    ''' Shows the tab that holds the button, as a user would, and clicks it.
+    ''' Shows the tab that holds the button, as a user would, and clicks it. Like a user, the test
+    ''' goes on while the click is handled (it may open a dialog).
     ''' </summary>
     Public Sub Click(button As Button)
-        OnUi(Sub()
-                 Dim page As Control = button.Parent
-                 While page IsNot Nothing AndAlso Not TypeOf page Is TabPage
-                     page = page.Parent
-                 End While
-                 If page IsNot Nothing Then Form.TabControlMain.SelectedTab = CType(page, TabPage)
-                 button.PerformClick()
-             End Sub)
+        Form.BeginInvoke(Sub()
+                             Dim page As Control = button.Parent
+                             While page IsNot Nothing AndAlso Not TypeOf page Is TabPage
+                                 page = page.Parent
+                             End While
+                             If page IsNot Nothing Then Form.TabControlMain.SelectedTab = CType(page, TabPage)
+                             button.PerformClick()
+                         End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Clicks a control as the mouse does: it takes the focus, then gets the click.
+    ''' </summary>
+    Public Sub UserClick(control As Control)
+        Form.BeginInvoke(Sub()
+                             control.Focus()
+                             control.GetType.GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {EventArgs.Empty})
+                         End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Clicks a grid cell as the mouse does.
+    ''' </summary>
+    Public Sub ClickCell(grid As DataGridView, row As Integer, column As Integer)
+        Form.BeginInvoke(Sub()
+                             Dim mouse As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
+                             grid.GetType.GetMethod("OnCellMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(
+                                 grid, {New DataGridViewCellMouseEventArgs(column, row, 5, 5, mouse)})
+                         End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The row of the scan grid that shows this SSID on this band, or -1.
+    ''' </summary>
+    Public Function ScanRow(band As String, ssid As String) As Integer
+        Return OnUi(Function() Form.DataGridViewScan.Rows.Cast(Of DataGridViewRow).ToList.FindIndex(
+                        Function(row) row.Cells(0).Value.ToString.StartsWith(band) And row.Cells(3).Value.ToString = ssid))
+    End Function
 
     Public Function LogText() As String
         Return OnUi(Function() String.Join(vbLf, Form.ListBoxDebug.Items.Cast(Of Object).Select(Function(item) item.ToString)))
