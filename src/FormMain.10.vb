@@ -259,7 +259,7 @@ Partial Public Class FormMain
     End Sub
 
     '######################################### Grid Events - Click #########################################
-    Private Sub DataGridViewTxPower_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridViewTxPower_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridViewTxPower.CellClick
         DataGridViewTxPower.ClearSelection()
     End Sub
 

@@ -84,10 +84,11 @@ Public Class FormRunner
     End Function
 
     ''' <summary>
-    ''' Shows the tab that holds the button, as a user would, and clicks it. Like a user, the test
-    ''' goes on while the click is handled (it may open a dialog).
+    ''' Shows the tab that holds the button, as a user would, and clicks it once it is enabled.
+    ''' Like a user, the test goes on while the click is handled (it may open a dialog).
     ''' </summary>
     Public Sub Click(button As Button)
+        WaitFor(Function() button.Enabled)
         Form.BeginInvoke(Sub()
                              Dim page As Control = button.Parent
                              While page IsNot Nothing AndAlso Not TypeOf page Is TabPage
@@ -102,10 +103,27 @@ Public Class FormRunner
     ''' Clicks a control as the mouse does: it takes the focus, then gets the click.
     ''' </summary>
     Public Sub UserClick(control As Control)
-        Form.BeginInvoke(Sub()
-                             control.Focus()
-                             control.GetType.GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {EventArgs.Empty})
-                         End Sub)
+        TakeFocus(control)
+        Form.BeginInvoke(Sub() control.GetType.GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {EventArgs.Empty}))
+    End Sub
+
+    ''' <summary>
+    ''' Picks a combo box entry as a user does: the box takes the focus, then the entry is chosen.
+    ''' </summary>
+    Public Sub UserSelect(combo As ComboBox, index As Integer)
+        TakeFocus(combo)
+        Form.BeginInvoke(Sub() combo.SelectedIndex = index)
+    End Sub
+
+    ''' <summary>
+    ''' Focuses the control, again until the window system's focus event has arrived.
+    ''' </summary>
+    Private Sub TakeFocus(control As Control)
+        WaitFor(Function()
+                    If control.Focused Then Return True
+                    control.Focus()
+                    Return False
+                End Function, 5)
     End Sub
 
     ''' <summary>
