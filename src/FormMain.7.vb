@@ -383,9 +383,9 @@ Partial Public Class FormMain
                 Exit While
             Catch exception As Exception
                 Dim message As String = exception.Message
-                ' The host-not-found case is told apart only by the exception text. Any other
-                ' wording is reported as a ping error.
-                If message.IndexOf("No such host") <> -1 Then
+                ' The host-not-found case is told apart only by the exception text (Mono says
+                ' "Could not resolve host"). Any other wording is reported as a ping error.
+                If message.IndexOf("No such host") <> -1 Or message.IndexOf("Could not resolve host") <> -1 Then
                     ThreadNetworkMessage("Ping - " & message)
                     m_NetworkStatus = "Host Not Found"
                     m_NetworkState = m_NetworkStates.Problem

@@ -96,7 +96,7 @@ Public Class ConsoleSession
             For Each pair As KeyValuePair(Of String, String) In reply.Items(0)
                 If pair.Key = ".id" Then Continue For
                 Dim value As String = Units(pair.Key, pair.Value)
-                If value.Contains(" ") Then value = Quote(pair.Key, value)
+                If value.Contains(" ") Then value = Quote("", value)
                 text.Append((pair.Key & ": ").PadLeft(width + 2) & value & vbCrLf)
             Next
         ElseIf menu = "system package" Then
@@ -121,7 +121,7 @@ Public Class ConsoleSession
                 For Each pair As KeyValuePair(Of String, String) In item
                     If pair.Key = ".id" Or (flagged And (pair.Key = "disabled" Or pair.Key = "running")) Then Continue For
                     If menu = "interface wireless" And Not flags.Contains("advanced") And Not m_Basic.Contains(pair.Key) Then Continue For
-                    text.Append(pair.Key & "=" & Quote(pair.Key, pair.Value) & " ")
+                    text.Append(pair.Key & "=" & If(flagged, Quote(pair.Key, pair.Value), Quote("", pair.Value)) & " ")
                 Next
                 text.Append(vbCrLf)
             Next
@@ -165,6 +165,9 @@ Public Class ConsoleSession
         Return value & "bps"
     End Function
 
+    ''' <summary>
+    ''' Quotes a value that needs it; the flagged listings quote names and SSIDs always.
+    ''' </summary>
     Private Function Quote(name As String, value As String) As String
         If value = "" Or value.IndexOfAny(" ;$?[]{}""".ToCharArray) <> -1 Or {"name", "ssid", "user", "password"}.Contains(name) Then
             Return """" & value.Replace("\", "\\").Replace("""", "\""") & """"

@@ -7,6 +7,7 @@ Imports System.Web.Script.Serialization
 
 ''' <summary>
 ''' An access point on the air, heard by wlan1's scan and joined when wlan1's settings match it.
+''' Without Dhcp it gives the DHCP client no address or gateway.
 ''' </summary>
 Public Class AccessPoint
     Public Property Band As String
@@ -16,6 +17,7 @@ Public Class AccessPoint
     Public Property Signal As Integer
     Public Property Snr As Integer
     Public Property Key As String = ""
+    Public Property Dhcp As Boolean = True
 End Class
 
 ''' <summary>
@@ -78,7 +80,7 @@ Public Class Router
 
     ''' <summary>
     ''' Replaces the airwaves with the access points of a JSON file: a list of objects with Band,
-    ''' Mac, Ssid, Channel, Signal, Snr and Key.
+    ''' Mac, Ssid, Channel, Signal, Snr, Key and Dhcp.
     ''' </summary>
     Public Sub LoadAirwaves(fileName As String)
         Airwaves = New JavaScriptSerializer().Deserialize(Of List(Of AccessPoint))(File.ReadAllText(fileName))
@@ -190,7 +192,7 @@ Public Class Router
                     Return Change(menu, item, values)
                 Case "add"
                     Dim item As Dictionary(Of String, String) = Add(menu, values.Select(Function(pair) pair.Key & "=" & pair.Value).ToArray)
-                    If menu.StartsWith("interface") And Not item.ContainsKey("disabled") Then item("disabled") = "true"
+                    If menu.StartsWith("interface") And Not item.ContainsKey("disabled") Then item("disabled") = "false"
                     Log("system,info", menu & " added by " & User)
                     Return New Reply
                 Case "remove"
@@ -277,7 +279,7 @@ Public Class Router
     Private Function DhcpClient() As Dictionary(Of String, String)
         Dim ap As AccessPoint = Joined()
         Dim values As New Dictionary(Of String, String) From {{".id", "*1"}, {"interface", "wlan1"}, {"add-default-route", "yes"}}
-        If ap Is Nothing Then
+        If ap Is Nothing OrElse Not ap.Dhcp Then
             values("status") = "searching..."
             Return values
         End If

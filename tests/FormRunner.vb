@@ -3,14 +3,17 @@ Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
-''' Runs the program's main form, its default instance, on a UI thread of its own as the program
-''' does, and lets a test read and click its controls on that thread.
+''' Runs the program's main form, its default instance, on a UI thread as the program does, and
+''' lets a test read and click its controls on that thread. All tests share one UI thread with a
+''' message loop, as the program has one.
 ''' </summary>
 Public Class FormRunner
     Implements IDisposable
 
     Public Form As MikroTikAid.FormMain
-    Private m_Thread As Thread
+    ''' <summary>The text of the last message box answered.</summary>
+    Public LastMessage As String
+    Private Shared s_Ui As Control
 
     Public Shared ReadOnly Property SettingsFile As String
         Get
@@ -28,17 +31,23 @@ Public Class FormRunner
     End Sub
 
     Public Sub New()
-        m_Thread = New Thread(Sub()
-                                  Form = MikroTikAid.My.MyProject.Forms.FormMain
-                                  Application.Run(Form)
-                              End Sub)
-        m_Thread.SetApartmentState(ApartmentState.STA)
-        m_Thread.IsBackground = True
-        m_Thread.Start()
-        Dim deadline As Date = Now.AddSeconds(20)
-        While (Form Is Nothing OrElse Not Form.IsHandleCreated) And Now < deadline
-            Thread.Sleep(50)
-        End While
+        If s_Ui Is Nothing Then
+            Dim ready As New ManualResetEvent(False)
+            Dim thread As New Thread(Sub()
+                                         s_Ui = New Control
+                                         s_Ui.CreateControl()
+                                         ready.Set()
+                                         Application.Run()
+                                     End Sub)
+            thread.SetApartmentState(ApartmentState.STA)
+            thread.IsBackground = True
+            thread.Start()
+            ready.WaitOne()
+        End If
+        s_Ui.Invoke(Sub()
+                        Form = MikroTikAid.My.MyProject.Forms.FormMain
+                        Form.Show()
+                    End Sub)
     End Sub
 
     Public Function OnUi(Of T)(read As Func(Of T)) As T
@@ -73,6 +82,8 @@ Public Class FormRunner
                 Dim caption As String = ""
                 open.Invoke(Sub()
                                 caption = open.Text
+                                Dim message As FieldInfo = open.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                If message IsNot Nothing Then LastMessage = CStr(message.GetValue(open))
                                 If text IsNot Nothing Then open.Controls.OfType(Of TextBox).First.Text = text
                                 open.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
                             End Sub)
@@ -150,7 +161,6 @@ Public Class FormRunner
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Form IsNot Nothing AndAlso Form.IsHandleCreated Then OnUi(Sub() Form.Close())
-        m_Thread.Join(20000)
+        OnUi(Sub() Form.Close())
     End Sub
 End Class
