@@ -30,7 +30,12 @@ Public Class FormRunner
         File.WriteAllLines(SettingsFile, text)
     End Sub
 
-    Public Sub New()
+    ''' <summary>
+    ''' Runs the function on the shared UI thread, starting that thread the first time. Every
+    ''' control of the tests is made there: Mono posts the continuations of Await to the thread
+    ''' that made the first control.
+    ''' </summary>
+    Public Shared Function OnUiThread(Of T)(run As Func(Of T)) As T
         If s_Ui Is Nothing Then
             Dim ready As New ManualResetEvent(False)
             Dim thread As New Thread(Sub()
@@ -44,10 +49,15 @@ Public Class FormRunner
             thread.Start()
             ready.WaitOne()
         End If
-        s_Ui.Invoke(Sub()
-                        Form = MikroTikAid.My.MyProject.Forms.FormMain
-                        Form.Show()
-                    End Sub)
+        Return CType(s_Ui.Invoke(run), T)
+    End Function
+
+    Public Sub New()
+        Form = OnUiThread(Function()
+                              Dim main As MikroTikAid.FormMain = MikroTikAid.My.MyProject.Forms.FormMain
+                              main.Show()
+                              Return main
+                          End Function)
     End Sub
 
     Public Function OnUi(Of T)(read As Func(Of T)) As T

@@ -3,16 +3,18 @@ Imports MikroTikAid.Library
 Public Class LibraryTests
 
     Private Function SortedColumn(compare As GridViewSortCompare, column As Integer, ParamArray rows()() As String) As String
-        Using grid As New DataGridView
-            grid.AllowUserToAddRows = False
-            grid.Columns.Add("A", "A")
-            grid.Columns.Add("B", "B")
-            For Each row As String() In rows
-                grid.Rows.Add(row)
-            Next
-            grid.Sort(compare)
-            Return String.Join(",", grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(column).Value.ToString))
-        End Using
+        Return FormRunner.OnUiThread(Function()
+                                         Using grid As New DataGridView
+                                             grid.AllowUserToAddRows = False
+                                             grid.Columns.Add("A", "A")
+                                             grid.Columns.Add("B", "B")
+                                             For Each row As String() In rows
+                                                 grid.Rows.Add(row)
+                                             Next
+                                             grid.Sort(compare)
+                                             Return String.Join(",", grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(column).Value.ToString))
+                                         End Using
+                                     End Function)
     End Function
 
     <Fact>
