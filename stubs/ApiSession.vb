@@ -3,7 +3,6 @@
 
 Imports System.Net.Sockets
 Imports System.Text
-Imports System.Threading
 
 Public Class ApiSession
     Private m_Router As Router
@@ -64,23 +63,8 @@ Public Class ApiSession
                 values.Remove(name)
             End If
         Next
-        For Each name As String In {".proplist", "once", "background", "rounds", "duration"}
-            If verb <> "set" And verb <> "add" Then values.Remove(name)
-        Next
-
         If menu = "interface wireless" And verb = "scan" Then
-            Dim request As New Dictionary(Of String, String)
-            For Each word As String In words.Skip(1)
-                If word.StartsWith("=") Then request(word.Substring(1, word.IndexOf("=", 1) - 1)) = word.Substring(word.IndexOf("=", 1) + 1)
-            Next
-            Dim seconds As Integer = 1
-            If request.ContainsKey("duration") Then
-                seconds = CInt(request("duration"))
-            ElseIf request.ContainsKey("rounds") Then
-                seconds = CInt(request("rounds"))
-            End If
-            Thread.Sleep(seconds * 1000)
-            For Each ap As AccessPoint In m_Router.Scan()
+            For Each ap As AccessPoint In m_Router.Scan(values)
                 Sentence("!re", "=address=" & ap.Mac, "=ssid=" & ap.Ssid, "=channel=" & ap.Channel,
                          "=sig=" & ap.Signal, "=nf=" & (ap.Signal - ap.Snr), "=snr=" & ap.Snr,
                          "=radio-name=" & ap.Mac.Replace(":", ""), "=privacy=" & If(ap.Key = "", "false", "true"))
@@ -88,6 +72,9 @@ Public Class ApiSession
             Sentence("!done")
             Return
         End If
+        For Each name As String In {".proplist", "once"}
+            If verb <> "set" And verb <> "add" Then values.Remove(name)
+        Next
 
         Dim reply As Reply = m_Router.Run(menu, verb, target, values, query)
         If reply.Error <> "" Then

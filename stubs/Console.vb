@@ -2,7 +2,6 @@
 
 Imports System.Net.Sockets
 Imports System.Text
-Imports System.Threading
 
 Public Class ConsoleSession
     Private Const IAC As Integer = 255
@@ -131,22 +130,15 @@ Public Class ConsoleSession
     End Function
 
     ''' <summary>
-    ''' Scans for the time asked (duration in seconds, or a second a round) and gives the table of
-    ''' the access points heard, P in the flag columns for those with a key.
+    ''' Scans and gives the table of the access points heard, P in the flag columns for those with
+    ''' a key.
     ''' </summary>
     Private Function Scan(values As Dictionary(Of String, String)) As String
-        Dim seconds As Integer = 1
-        If values.ContainsKey("duration") Then
-            seconds = CInt(values("duration"))
-        ElseIf values.ContainsKey("rounds") Then
-            seconds = CInt(values("rounds"))
-        End If
-        Thread.Sleep(seconds * 1000)
         Dim text As New StringBuilder
         text.Append("Flags: A - active, P - privacy, R - routeros-network, N - nstreme, T - tdma, W - wds, B - bridge" & vbCrLf)
         text.Append("       " & "ADDRESS".PadRight(18) & "SSID".PadRight(33) & "CHANNEL".PadRight(21) &
                     "SIG".PadRight(6) & "NF".PadRight(3) & "SNR".PadRight(4) & "RADIO-NAME" & vbCrLf)
-        For Each ap As AccessPoint In m_Router.Scan()
+        For Each ap As AccessPoint In m_Router.Scan(values)
             text.Append(" A  " & If(ap.Key = "", " ", "P") & "  " & ap.Mac.PadRight(18) & ap.Ssid.PadRight(33) &
                         ap.Channel.PadRight(21) & ap.Signal.ToString.PadRight(4) & (ap.Signal - ap.Snr).ToString.PadRight(5) &
                         ap.Snr.ToString.PadRight(4) & ap.Mac.Replace(":", "") & vbCrLf)

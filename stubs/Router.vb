@@ -242,9 +242,17 @@ Public Class Router
     End Function
 
     ''' <summary>
-    ''' The access points wlan1 hears on its band.
+    ''' Scans for the time asked (duration in seconds, or a second a round, one round when neither
+    ''' is given) and gives the access points wlan1 hears on its band.
     ''' </summary>
-    Public Function Scan() As List(Of AccessPoint)
+    Public Function Scan(values As Dictionary(Of String, String)) As List(Of AccessPoint)
+        Dim seconds As Integer = 1
+        If values.ContainsKey("duration") Then
+            seconds = CInt(values("duration"))
+        ElseIf values.ContainsKey("rounds") Then
+            seconds = CInt(values("rounds"))
+        End If
+        Threading.Thread.Sleep(seconds * 1000)
         SyncLock Me
             Return Airwaves.Where(Function(ap) Wireless("band").StartsWith(ap.Band)).ToList
         End SyncLock
