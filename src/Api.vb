@@ -19,14 +19,7 @@ Namespace Common
         Public Function Open(address As String) As Boolean
             Close()
             Try
-                m_Client = New TcpClient
-                Dim connect As IAsyncResult = m_Client.BeginConnect(address, m_Port, Nothing, Nothing)
-                If Not connect.AsyncWaitHandle.WaitOne(5000) Then
-                    m_Error = "Api - Open - " & address & " - No Answer"
-                    Close()
-                    Return False
-                End If
-                m_Client.EndConnect(connect)
+                m_Client = TcpOpen(address, m_Port)
                 m_Client.ReceiveTimeout = m_Timeout
                 m_Stream = m_Client.GetStream
                 Return True

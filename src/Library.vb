@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Net.Sockets
 
 Namespace Library
 
@@ -82,6 +83,26 @@ Namespace Library
             form.Activate()
             form.BringToFront()
             Return True
+        End Function
+
+    End Module
+
+    Public Module Network
+
+        ''' <summary>
+        ''' Opens a TCP connection, waiting at most five seconds for the other end to answer.
+        ''' </summary>
+        Public Function TcpOpen(address As String, port As Integer) As TcpClient
+            Dim client As New TcpClient
+            Try
+                Dim connect As IAsyncResult = client.BeginConnect(address, port, Nothing, Nothing)
+                If Not connect.AsyncWaitHandle.WaitOne(5000) Then Throw New TimeoutException("No Answer")
+                client.EndConnect(connect)
+                Return client
+            Catch
+                client.Close()
+                Throw
+            End Try
         End Function
 
     End Module

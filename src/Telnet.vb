@@ -31,14 +31,7 @@ Namespace General
         Public Function Open(address As String, port As Integer) As Boolean
             Close()
             Try
-                m_Client = New TcpClient
-                Dim connect As IAsyncResult = m_Client.BeginConnect(address, port, Nothing, Nothing)
-                If Not connect.AsyncWaitHandle.WaitOne(5000) Then
-                    m_Error = "Telnet - Open - " & address & " - No Answer"
-                    Close()
-                    Return False
-                End If
-                m_Client.EndConnect(connect)
+                m_Client = TcpOpen(address, port)
                 m_Stream = m_Client.GetStream
                 Return True
             Catch ex As Exception
