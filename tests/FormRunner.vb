@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports RouterStandIn
 Imports System.Threading
 
 ''' <summary>
@@ -20,6 +21,16 @@ Public Class FormRunner
             Return Path.Combine(Path.GetDirectoryName(GetType(MikroTikAid.FormMain).Assembly.Location), "MikroTikAid.ini")
         End Get
     End Property
+
+    ''' <summary>
+    ''' Starts a router stand-in of the test's own on a loopback address: a new one, or the one
+    ''' given, set up as the test needs.
+    ''' </summary>
+    Public Shared Function StartRouter(address As String, Optional router As Router = Nothing) As Server
+        Dim server As New Server(If(router, New Router))
+        server.Start(address, 23, 8728)
+        Return server
+    End Function
 
     ''' <summary>
     ''' Writes the settings file the form recalls at start, with the router at this machine.

@@ -53,9 +53,9 @@ Public Class LoginTests
 
     <Fact>
     Public Sub ChannelWidthPromptNoLeavesItAndYesSetsTwentyMegahertz()
-        Dim server As New Server(New Router)
-        server.Router.Wireless("channel-width") = "20/40mhz-Ce"
-        server.Start("127.0.0.5", 23, 8728)
+        Dim router As New Router
+        router.Wireless("channel-width") = "20/40mhz-Ce"
+        Dim server As Server = FormRunner.StartRouter("127.0.0.5", router)
         Try
             FormRunner.WriteSettings("127.0.0.5", True, "[Scan]", "Duration=1")
             Using runner As New FormRunner
@@ -75,8 +75,7 @@ Public Class LoginTests
 
     <Fact>
     Public Sub OldRouterOsRemindsOnceAndKeepsTheAnswer()
-        Dim server As New Server(New Router("6.39.3"))
-        server.Start("127.0.0.6", 23, 8728)
+        Dim server As Server = FormRunner.StartRouter("127.0.0.6", New Router("6.39.3"))
         Try
             FormRunner.WriteSettings("127.0.0.6", True, "[Scan]", "Duration=1")
             Using runner As New FormRunner

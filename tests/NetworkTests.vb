@@ -7,12 +7,6 @@ Imports RouterStandIn
 Public Class NetworkTests
     Private Const Site As String = "www.mikrotikaid-test.com"
 
-    Private Function StartRouter(address As String) As Server
-        Dim server As New Server(New Router)
-        server.Start(address, 23, 8728)
-        Return server
-    End Function
-
     ''' <summary>
     ''' Logs in and connects to the SSID on 2 GHz, clicking its scan row.
     ''' </summary>
@@ -24,7 +18,7 @@ Public Class NetworkTests
 
     <Fact>
     Public Sub NetworkStatusFollowsPingAndWebPageToOkThenBlocked()
-        Dim server As Server = StartRouter("127.0.0.31")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.31")
         Using web As New WebServer(Site, "portal.mikrotikaid-test.com")
             web.Pages(Site & "/") = "<html><body>OK</body></html>"
             web.Pages("portal.mikrotikaid-test.com/") = "<html><body>Login</body></html>"
@@ -63,7 +57,7 @@ Public Class NetworkTests
 
     <Fact>
     Public Sub NoGatewayIsLocalAndAnUnknownHostIsHostNotFound()
-        Dim server As Server = StartRouter("127.0.0.32")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.32")
         server.Router.Airwaves.Find(Function(ap) ap.Ssid = "Cafe Open").Dhcp = False
         Try
             FormRunner.WriteSettings("127.0.0.32", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled",
@@ -83,7 +77,7 @@ Public Class NetworkTests
 
     <Fact>
     Public Sub NetworkUrlWithoutComIsASettingError()
-        Dim server As Server = StartRouter("127.0.0.33")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.33")
         Try
             FormRunner.WriteSettings("127.0.0.33", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled", "[Network]", "Url=www.mikrotikaid-test.org")
             Using runner As New FormRunner
@@ -110,7 +104,7 @@ Public Class NetworkTests
 
     <Fact>
     Public Sub SearchConnectsEachPublicNetworkAndAsksWhenInternetIsFound()
-        Dim server As Server = StartRouter("127.0.0.34")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.34")
         Using web As New WebServer(Site)
             web.Pages(Site & "/") = "<html><body>OK</body></html>"
             FormRunner.WriteSettings("127.0.0.34", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled",
@@ -135,7 +129,7 @@ Public Class NetworkTests
 
     <Fact>
     Public Sub VpnInstallsOnTheRouterUninstallsAndMeasuresDelay()
-        Dim server As Server = StartRouter("127.0.0.35")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.35")
         Dim router As Router = server.Router
         Using web As New WebServer("vpn1.mikrotikaid-test.com")
             FormRunner.WriteSettings("127.0.0.35", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled", "[Vpn]", "Disclaimer=False")

@@ -14,12 +14,10 @@ Public Class OptionsTests
     ''' read back from the router.
     ''' </summary>
     Private Sub OptionsSetAndReadBack(address As String, face As String)
-        Dim server As New Server(New Router)
-        SyncLock server.Router
-            server.Router.Menus("ip dns")(0)("servers") = "208.67.222.222,208.67.220.220"
-            server.Router.Wireless("distance") = "indoors"
-        End SyncLock
-        server.Start(address, 23, 8728)
+        Dim router As New Router
+        router.Menus("ip dns")(0)("servers") = "208.67.222.222,208.67.220.220"
+        router.Wireless("distance") = "indoors"
+        Dim server As Server = FormRunner.StartRouter(address, router)
         Try
             FormRunner.WriteSettings(address, True, "[Scan]", "Duration=1", "[Settings]", "Interface=" & face)
             Using runner As New FormRunner
@@ -76,8 +74,7 @@ Public Class OptionsTests
     ''' Details logs the polling, Pause drops lines and System fetches the router's log.
     ''' </summary>
     Private Sub LogDetailsPauseAndSystem(address As String, face As String)
-        Dim server As New Server(New Router)
-        server.Start(address, 23, 8728)
+        Dim server As Server = FormRunner.StartRouter(address)
         Try
             FormRunner.WriteSettings(address, True, "[Scan]", "Duration=1", "[Settings]", "Interface=" & face, "Debug=False")
             Using runner As New FormRunner

@@ -49,8 +49,7 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub DefaultButtonLogsOutAndPutsTheDefaultsBack()
-        Dim server As New Server(New Router)
-        server.Start("127.0.0.41", 23, 8728)
+        Dim server As Server = FormRunner.StartRouter("127.0.0.41")
         Try
             FormRunner.WriteSettings("127.0.0.41", True, "[Connect]", "Timeout=17", "[Scan]", "Duration=1", "Forget Last=30")
             Using runner As New FormRunner

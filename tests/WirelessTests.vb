@@ -5,12 +5,6 @@ Imports RouterStandIn
 ''' </summary>
 Public Class WirelessTests
 
-    Private Function StartRouter(address As String) As Server
-        Dim server As New Server(New Router)
-        server.Start(address, 23, 8728)
-        Return server
-    End Function
-
     Private Function Grid(runner As FormRunner, row As Integer, column As Integer) As String
         Return runner.OnUi(Function() runner.Form.DataGridViewScan.Rows(row).Cells(column).Value.ToString)
     End Function
@@ -21,7 +15,7 @@ Public Class WirelessTests
 
     <Fact>
     Public Sub ScanListsEachBandWithCountsAndForgetsOldEntries()
-        Dim server As Server = StartRouter("127.0.0.11")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.11")
         Try
             FormRunner.WriteSettings("127.0.0.11", True, "[Scan]", "Duration=1", "Forget Last=3")
             Using runner As New FormRunner
@@ -45,7 +39,7 @@ Public Class WirelessTests
 
     <Fact>
     Public Sub BothBandsDisabledShowNoSelectedScanBands()
-        Dim server As Server = StartRouter("127.0.0.12")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.12")
         Try
             FormRunner.WriteSettings("127.0.0.12", True, "[Scan]", "Band2=2GHz-Disabled", "Band5=5GHz-Disabled")
             Using runner As New FormRunner
@@ -60,7 +54,7 @@ Public Class WirelessTests
 
     <Fact>
     Public Sub SortOrderResortsAndPublicOnlyHidesPrivateRows()
-        Dim server As Server = StartRouter("127.0.0.13")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.13")
         Try
             ' The fourth order is the one of the Settings sort grid: here channel, descending.
             FormRunner.WriteSettings("127.0.0.13", True, "[Scan]", "Duration=1", "SortOrder=3",
@@ -85,7 +79,7 @@ Public Class WirelessTests
 
     <Fact>
     Public Sub ConnectBySsidAsksForAPrivatePasswordOnceAndKeepsIt()
-        Dim server As Server = StartRouter("127.0.0.14")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.14")
         Try
             FormRunner.WriteSettings("127.0.0.14", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled")
             Using runner As New FormRunner
@@ -123,7 +117,7 @@ Public Class WirelessTests
 
     <Fact>
     Public Sub ConnectByMacJoinsThatBssidAndDropsAnother()
-        Dim server As Server = StartRouter("127.0.0.15")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.15")
         Try
             FormRunner.WriteSettings("127.0.0.15", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled", "[Connect]", "By=1")
             Using runner As New FormRunner
@@ -147,7 +141,7 @@ Public Class WirelessTests
 
     <Fact>
     Public Sub DisconnectCancelTimeoutAndDropEndTheConnection()
-        Dim server As Server = StartRouter("127.0.0.16")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.16")
         Try
             FormRunner.WriteSettings("127.0.0.16", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled", "[Connect]", "Timeout=3",
                                      "[Password]", "RowCount=2", "Data(0,0)=Marina Guest", "Data(0,1)=not-the-key")
@@ -183,7 +177,7 @@ Public Class WirelessTests
     ''' </summary>
     <Fact>
     Public Sub ScanWhileConnectedKeepsUpdatingTheConnectedBand()
-        Dim server As Server = StartRouter("127.0.0.17")
+        Dim server As Server = FormRunner.StartRouter("127.0.0.17")
         Try
             FormRunner.WriteSettings("127.0.0.17", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled", "Background=False",
                                      "[Settings]", "Interface=Api")
