@@ -82,8 +82,9 @@ Public Class NetworkTests
             FormRunner.WriteSettings("127.0.0.33", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled", "[Network]", "Url=www.mikrotikaid-test.org")
             Using runner As New FormRunner
                 Connect(runner, "Harbour Free")
+                ' The Log tab keeps the error; the status bar may be written over by the process thread.
                 Assert.True(runner.WaitFor(Function() runner.LogText.Contains("Logoff")), runner.LogText)
-                Assert.Contains("Internet - Url Setting - Unknown Host www.mikrotikaid-test.org", runner.OnUi(Function() runner.Form.ToolStripStatusLabelStatus.Text))
+                Assert.Contains("Internet - Url Setting - Unknown Host www.mikrotikaid-test.org", runner.LogText)
             End Using
         Finally
             server.Stop()
