@@ -184,8 +184,8 @@ Partial Public Class FormMain
         If Not CheckInteger(TextBoxSearchRevisit, m_SearchRevisit, False) Then Return False
         If Not CheckInteger(TextBoxSearchSignal, m_SearchSignal, False) Then Return False
         m_SearchSort = New GridViewSortCompare()
-        ' Search results sort by column index 5, numerically ascending.
-        m_SearchSort.Add(5, GridViewSortDirections.NumericAscending)
+        ' Search results sort by column index 5, numerically descending: the strongest first.
+        m_SearchSort.Add(5, GridViewSortDirections.NumericDescending)
         If Not CheckInteger(TextBoxSearchTimeout, m_SearchTimeout, False) Then Return False
         ' System
         DataGridViewRecommend.Rows.Clear()

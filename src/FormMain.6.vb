@@ -510,8 +510,9 @@ Partial Public Class FormMain
                 'no sort order - exit
                 Me.DataGridViewScan.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
                 ' This exit restores autosize and releases the sort lock, skipping the invalid
-                ' marking, colouring, title and no-public check. m_ScanSort stays assigned, so
-                ' later calls skip this test and sort.
+                ' marking, colouring, title and no-public check. m_ScanSort is cleared, so the
+                ' next call builds it again.
+                m_ScanSort = Nothing
                 ScanSortUnlock()
                 Return
             End If

@@ -77,7 +77,8 @@ Partial Public Class FormMain
         SettingsRecallData("Scan", "Rounds", TextBoxScanRounds.Text, FileName)
 
         ' The sort order is recalled before its grid because the restored index decides whether
-        ' the ScanSort section is read at all.
+        ' the ScanSort section is read at all. Picking an order later reads only the grid.
+        SettingsRecallData("Scan", "SortOrder", ComboBoxScanSortOrder.SelectedIndex, FileName)
         SettingsRecallScanOrder(FileName)
 
         SettingsRecallData("Search", "Debug", CheckBoxSearchDebug.Checked, FileName)
@@ -94,6 +95,9 @@ Partial Public Class FormMain
 
         SettingsRecallData("Settings", "Interface", ComboBoxInterface.Text, FileName)
 
+        SettingsRecallData("Settings", "Telent Hieght", TextBoxTelnetHeight.Text, FileName)
+
+        SettingsRecallData("Settings", "Telnet Width", TextBoxTelnetWidth.Text, FileName)
 
         SettingsRecallData("System", "Version Check", m_SystemVersionCheck, FileName)
 
@@ -126,8 +130,6 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub SettingsRecallScanOrder(Filename As String)
-
-        SettingsRecallData("Scan", "SortOrder", ComboBoxScanSortOrder.SelectedIndex, Filename)
 
         ' Only index 3 keeps a ScanSort grid. For any other order, neither the grid nor its
         ' section is touched.

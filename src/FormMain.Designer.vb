@@ -1215,6 +1215,7 @@ Partial Class FormMain
         Me.TextBoxSearchSignal.Name = "TextBoxSearchSignal"
         Me.TextBoxSearchSignal.Size = New System.Drawing.Size(31, 20)
         Me.TextBoxSearchSignal.TabIndex = 5
+        Me.TextBoxSearchSignal.Tag = "Search Signal"
         Me.TextBoxSearchSignal.Text = "-85"
         '
         'Label19

@@ -106,6 +106,7 @@ Public Class NetworkTests
     <Fact>
     Public Sub SearchConnectsEachPublicNetworkAndAsksWhenInternetIsFound()
         Dim server As Server = FormRunner.StartRouter("127.0.0.34")
+        server.Router.Airwaves.Add(New AccessPoint With {.Band = "2ghz", .Mac = "50:6F:9A:A0:00:09", .Ssid = "Dock Faint", .Channel = "2437/20/g", .Signal = -90, .Snr = 8})
         Using web As New WebServer(Site)
             web.Pages(Site & "/") = "<html><body>OK</body></html>"
             FormRunner.WriteSettings("127.0.0.34", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled",
@@ -115,12 +116,12 @@ Public Class NetworkTests
                     Assert.True(runner.WaitFor(Function() runner.ScanRow("2ghz", "Cafe Open") <> -1 And .ButtonConnect.Text = "Connect"), runner.LogText)
                     runner.Click(.ButtonSearch)
                     Assert.Equal("Stop", runner.OnUi(Function() .ButtonSearch.Text))
-                    ' Public networks only, weakest first: Cafe Open, then Harbour Free.
+                    ' Public networks at or above -85 only, strongest first: Harbour Free, then Cafe Open.
                     Assert.Equal("Internet Found" & vbLf & vbLf & "Do you want to Continue Searching?", AnswerSearchDialog(runner, "Yes"))
-                    Assert.Equal({"Cafe Open", "OK", "1"}, runner.OnUi(Function() {.DataGridViewSearch.Rows(0).Cells(3).Value, .DataGridViewSearch.Rows(0).Cells(8).Value, .DataGridViewSearch.Rows(0).Cells(7).Value}))
+                    Assert.Equal({"Harbour Free", "OK", "1"}, runner.OnUi(Function() {.DataGridViewSearch.Rows(0).Cells(3).Value, .DataGridViewSearch.Rows(0).Cells(8).Value, .DataGridViewSearch.Rows(0).Cells(7).Value}))
                     AnswerSearchDialog(runner, "No")
-                    Assert.Equal({"Harbour Free", "OK"}, runner.OnUi(Function() {.DataGridViewSearch.Rows(1).Cells(3).Value, .DataGridViewSearch.Rows(1).Cells(8).Value}))
-                    Assert.Equal(2, runner.OnUi(Function() .DataGridViewSearch.RowCount))
+                    Assert.Equal({"Cafe Open", "OK"}, runner.OnUi(Function() {.DataGridViewSearch.Rows(1).Cells(3).Value, .DataGridViewSearch.Rows(1).Cells(8).Value}))
+                    Assert.Equal({"Dock Faint", ""}, runner.OnUi(Function() {.DataGridViewSearch.Rows(2).Cells(3).Value, .DataGridViewSearch.Rows(2).Cells(7).Value}))
                     Assert.True(runner.WaitFor(Function() .ButtonSearch.Text = "Start" And Not .ToolStripStatusLabelSearch.Visible))
                 End With
             End Using

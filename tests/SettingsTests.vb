@@ -16,6 +16,8 @@ Public Class SettingsTests
                                 .ComboBoxInterface.SelectedIndex = 0
                                 .TextBoxNetworkUrl.Text = "www.mikrotikaid-test.com"
                                 .TextBoxSearchSignal.Text = "-70"
+                                .TextBoxTelnetHeight.Text = "100"
+                                .TextBoxTelnetWidth.Text = "200"
                                 .TextBoxVpnServer.Text = "vpn1.mikrotikaid-test.com"
                                 .Height = 600
                                 .DataGridViewWirelessPassword.Rows.Add("Harbour Wifi", "secret123")
@@ -35,6 +37,7 @@ Public Class SettingsTests
                                 Assert.Equal("Api", .ComboBoxInterface.Text)
                                 Assert.Equal("www.mikrotikaid-test.com", .TextBoxNetworkUrl.Text)
                                 Assert.Equal("-70", .TextBoxSearchSignal.Text)
+                                Assert.Equal({"100", "200"}, {.TextBoxTelnetHeight.Text, .TextBoxTelnetWidth.Text})
                                 Assert.Equal("vpn1.mikrotikaid-test.com", .TextBoxVpnServer.Text)
                                 Assert.Equal(600, .Height)
                                 Assert.Equal("Harbour Wifi", .DataGridViewWirelessPassword.Rows(0).Cells(0).Value)
@@ -84,6 +87,15 @@ Public Class SettingsTests
                 runner.UserClick(.TextBoxScanDuration)
                 Assert.Equal("MikroTikAid - " & runner.OnUi(Function() .TextBoxScanDuration.Tag.ToString), runner.AnswerMessageBox("OK", text:=""))
                 Assert.True(runner.WaitFor(Function() .TextBoxScanDuration.Text = "10"))
+                ' The Search tab's Min Signal Level box is asked again when the mouse leaves it.
+                runner.OnUi(Sub()
+                                .TabControlMain.SelectedTab = .TabPageSearch
+                                .TextBoxSearchSignal.Text = "-6x"
+                            End Sub)
+                runner.UserClick(.TextBoxSearchSignal)
+                runner.Form.BeginInvoke(Sub() .TextBoxSearchSignal.GetType.GetMethod("OnMouseLeave", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(.TextBoxSearchSignal, {EventArgs.Empty}))
+                Assert.Equal("MikroTikAid - Search Signal", runner.AnswerMessageBox("OK", text:="-70"))
+                Assert.True(runner.WaitFor(Function() .TextBoxSearchSignal.Text = "-70"))
 
                 ' A blank cell in the password grid: asked for when the mouse leaves the grid.
                 runner.OnUi(Sub()

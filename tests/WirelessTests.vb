@@ -56,13 +56,22 @@ Public Class WirelessTests
     Public Sub SortOrderResortsAndPublicOnlyHidesPrivateRows()
         Dim server As Server = FormRunner.StartRouter("127.0.0.13")
         Try
-            ' The fourth order is the one of the Settings sort grid: here channel, descending.
-            FormRunner.WriteSettings("127.0.0.13", True, "[Scan]", "Duration=1", "SortOrder=3",
-                                     "[ScanSort]", "RowCount=2", "Data(0,0)=Channel", "Data(0,1)=StringDescending")
+            ' The fourth order is the one of the Settings sort grid, saved with a cell that names no column.
+            FormRunner.WriteSettings("127.0.0.13", True, "[Scan]", "Duration=1", "SortOrder=0",
+                                     "[ScanSort]", "RowCount=2", "Data(0,0)=Bnd", "Data(0,1)=StringDescending")
             Using runner As New FormRunner
                 Assert.True(runner.WaitFor(Function() runner.Form.DataGridViewScan.RowCount = 5), runner.LogText)
-                Assert.Equal("Settings", runner.OnUi(Function() runner.Form.ComboBoxConnectSortOrder.Text))
-                Assert.True(runner.WaitFor(Function() runner.Form.DataGridViewScan.Rows(0).Cells(3).Value.ToString = "Yacht Club"))
+                runner.OnUi(Sub() runner.Form.ComboBoxScanSortOrder.SelectedIndex = 3)
+                Assert.Equal({"Settings", "Settings"}, runner.OnUi(Function() {runner.Form.ComboBoxScanSortOrder.Text, runner.Form.ComboBoxConnectSortOrder.Text}))
+                Assert.True(runner.WaitFor(Function() runner.LogText.Contains("Scan Sort - Error - Column=-1") And runner.Form.ButtonLogin.Text = "Login"), runner.LogText)
+                ' Login clears the log; its first scan fails on the same cell.
+                runner.Click(runner.Form.ButtonLogin)
+                Assert.True(runner.WaitFor(Function() runner.LogText.Contains("Scan Sort - Error - Column=-1") And runner.LogText.Contains("Logoff")), runner.LogText)
+                ' Corrected to channel, descending: the next login sorts by it.
+                runner.OnUi(Sub() runner.Form.DataGridViewScanSort.Rows(0).Cells(0).Value = "Channel")
+                runner.Click(runner.Form.ButtonLogin)
+                Assert.True(runner.WaitFor(Function() runner.Form.DataGridViewScan.RowCount = 5 AndAlso
+                                               runner.Form.DataGridViewScan.Rows(0).Cells(3).Value.ToString = "Yacht Club"), runner.LogText)
                 runner.OnUi(Sub() runner.Form.ComboBoxScanSortOrder.SelectedIndex = 1)
                 Assert.Equal(1, runner.OnUi(Function() runner.Form.ComboBoxConnectSortOrder.SelectedIndex))
                 Assert.True(runner.WaitFor(Function() runner.Form.DataGridViewScan.RowCount = 5 AndAlso
