@@ -803,7 +803,7 @@ Partial Public Class FormMain
             Case Else
                 ' Keys other than Delete, Backspace and the arrows are let through only for 0-9
                 ' and A-F. Any other key is suppressed with a beep.
-                Dim keyText As String = ChrW(e.KeyValue)
+                Dim keyText As String = ChrW(e.KeyCode)
                 If (((keyText >= "a") And (keyText <= "f")) Or
                     ((keyText >= "A") And (keyText <= "F")) Or
                     ((keyText >= "0") And (keyText <= "9"))) Then

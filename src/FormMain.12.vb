@@ -459,7 +459,7 @@ Partial Public Class FormMain
       Return "Abort"
 
     Catch ex As Exception
-      If ex.Message.IndexOf("No such host") <> -1 Then
+      If ex.Message.IndexOf("No such host") <> -1 Or ex.Message.IndexOf("Could not resolve host") <> -1 Then
         Return "No Host"
       Else
         Return "Except"

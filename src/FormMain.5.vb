@@ -377,9 +377,11 @@ Partial Public Class FormMain
                 End If
             End If
             If row.IndexOf("!re") = -1 Then Continue For
-            ' The API path never fills the security value, so rows added here carry an empty
-            ' security string.
+            ' The privacy flag (RouterOS's P flag as a value) gives the security, "private" or
+            ' "public", as the telnet scan reads it.
             numbers = ""
+            m_Api.GetValue(row, "privacy", numbers)
+            numbers = If(numbers = "true", "private", "public")
             If ApiCheckValue(row, "address", address) = False Then Return False
             If ApiCheckValue(row, "ssid", ssid) = False Then Return False
             If ApiCheckValue(row, "channel", channel) = False Then Return False

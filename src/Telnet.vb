@@ -46,15 +46,20 @@ Namespace General
         ''' unread. The router asking for the login again means the login failed.
         ''' </summary>
         Public Function Login(user As String, password As String) As Boolean
-            If Not Read("Login: ").EndsWith("Login: ") Then
-                m_Error = "Telnet - Login - No Login Prompt"
+            Try
+                If Not Read("Login: ").EndsWith("Login: ") Then
+                    m_Error = "Telnet - Login - No Login Prompt"
+                    Return False
+                End If
+                WriteLine(user)
+                If Not Read("Password: ").EndsWith("Password: ") Then
+                    m_Error = "Telnet - Login - No Password Prompt"
+                    Return False
+                End If
+            Catch ex As SocketException
+                m_Error = "Telnet - Login - " & ex.Message
                 Return False
-            End If
-            WriteLine(user)
-            If Not Read("Password: ").EndsWith("Password: ") Then
-                m_Error = "Telnet - Login - No Password Prompt"
-                Return False
-            End If
+            End Try
             WriteLine(password)
             Dim deadline As Date = Now.AddMilliseconds(m_Timeout)
             Do
@@ -90,15 +95,18 @@ Namespace General
         End Function
 
         ''' <summary>
-        ''' Gives the text up to and including the terminator. Past the wait, or when the link
-        ''' closes, it gives what it has.
+        ''' Gives the text up to and including the terminator. Past the wait it gives what it has;
+        ''' a link that closes before the terminator throws, as the API's reads fail.
         ''' </summary>
         Public Function Read(terminator As String) As String
             Dim deadline As Date = Now.AddMilliseconds(m_Timeout)
             Dim position As Integer = m_Buffer.ToString.IndexOf(terminator)
-            While position = -1 AndAlso Now < deadline AndAlso Receive(100)
+            Dim open As Boolean = True
+            While position = -1 AndAlso Now < deadline AndAlso open
+                open = Receive(100)
                 position = m_Buffer.ToString.IndexOf(terminator)
             End While
+            If Not open AndAlso position = -1 Then Throw New SocketException(SocketError.ConnectionReset)
             Dim length As Integer = m_Buffer.Length
             If position <> -1 Then length = position + terminator.Length
             Dim text As String = m_Buffer.ToString(0, length)

@@ -16,6 +16,7 @@ Imports System.Threading
 Public Class Server
     Public Router As Router
     Private m_Listeners As New List(Of TcpListener)
+    Private m_Clients As New List(Of TcpClient)
 
     Public Sub New(router As Router)
         Me.Router = router
@@ -35,6 +36,9 @@ Public Class Server
                                      Try
                                          Do
                                              Dim client As TcpClient = listener.AcceptTcpClient()
+                                             SyncLock m_Clients
+                                                 m_Clients.Add(client)
+                                             End SyncLock
                                              Dim worker As New Thread(Sub() session(client))
                                              worker.IsBackground = True
                                              worker.Start()
@@ -46,10 +50,16 @@ Public Class Server
         accept.Start()
     End Sub
 
+    ''' <summary>
+    ''' Stops listening and closes the sessions, as a router that goes away.
+    ''' </summary>
     Public Sub [Stop]()
         For Each listener As TcpListener In m_Listeners
             listener.Stop()
         Next
+        SyncLock m_Clients
+            m_Clients.ForEach(Sub(client) client.Close())
+        End SyncLock
     End Sub
 End Class
 

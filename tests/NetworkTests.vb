@@ -171,9 +171,11 @@ Public Class NetworkTests
                                     .DataGridViewVpnServer, {New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0))}))
                     Assert.True(runner.WaitFor(Function() .LabelVpnStatus.Text = "connected"), runner.LogText)
 
+                    runner.OnUi(Sub() .DataGridViewVpnServer.Rows.Add("nohost.mikrotikaid-test.com", "", ""))
                     runner.Click(.ButtonVpnDelay)
-                    Assert.True(runner.WaitFor(Function() .DataGridViewVpnServer.Rows(0).Cells(2).Value.ToString.EndsWith(" ms")),
-                                runner.OnUi(Function() .DataGridViewVpnServer.Rows(0).Cells(2).Value.ToString))
+                    Assert.True(runner.WaitFor(Function() .DataGridViewVpnServer.Rows(0).Cells(2).Value.ToString.EndsWith(" ms") And
+                                                   .DataGridViewVpnServer.Rows(1).Cells(2).Value.ToString = "No Host"),
+                                runner.OnUi(Function() .DataGridViewVpnServer.Rows(0).Cells(2).Value.ToString & " " & .DataGridViewVpnServer.Rows(1).Cells(2).Value.ToString))
                 End With
             End Using
             Assert.Contains("Disclaimer=True", IO.File.ReadAllText(FormRunner.SettingsFile))

@@ -175,6 +175,9 @@ Public Class WirelessTests
                     server.Router.Airwaves.RemoveAll(Function(ap) ap.Ssid = "Harbour Free")
                 End SyncLock
                 Assert.True(runner.WaitFor(Function() runner.Form.DataGridViewConnect.Rows(0).Cells(0).Value.ToString = "Connection Dropped"), runner.LogText)
+                ' The router going away ends the session.
+                server.Stop()
+                Assert.True(runner.WaitFor(Function() runner.LogText.Contains("Connection reset by peer") And runner.LogText.Contains("Logoff")), runner.LogText)
             End Using
         Finally
             server.Stop()
@@ -192,6 +195,7 @@ Public Class WirelessTests
                                      "[Settings]", "Interface=Api")
             Using runner As New FormRunner
                 Assert.True(runner.WaitFor(Function() runner.ScanRow("2ghz", "Cafe Open") <> -1), runner.LogText)
+                Assert.True(runner.WaitFor(Function() runner.Form.Text = "MikroTikAid - Scan - Public 2 - Private 1"), runner.LogText)
                 runner.ClickCell(runner.Form.DataGridViewScan, runner.ScanRow("2ghz", "Harbour Free"), 3)
                 Assert.True(Connected(runner), runner.LogText)
                 Assert.True(runner.WaitFor(Function() runner.Form.CheckBoxScanBackground.Visible))
