@@ -46,9 +46,9 @@ Public Class OptionsTests
 
                     Assert.True(runner.WaitFor(Function() .ComboBoxWlanMac.Text = "MikroTik" And .LabelWlanMac.Text = "Current"))
                     ' In the MAC box capital hex letters are let through like small ones; other letters are not.
-                    Dim keys As KeyEventArgs() = {New KeyEventArgs(Windows.Forms.Keys.A Or Windows.Forms.Keys.Shift), New KeyEventArgs(Windows.Forms.Keys.G)}
-                    runner.OnUi(Sub() Array.ForEach(keys, Sub(key) .MaskedTextBoxWlanMac.GetType.GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(.MaskedTextBoxWlanMac, {key})))
-                    Assert.Equal({False, True}, keys.Select(Function(key) key.SuppressKeyPress))
+                    Dim presses As KeyEventArgs() = {New KeyEventArgs(Keys.A Or Keys.Shift), New KeyEventArgs(Keys.G)}
+                    runner.OnUi(Sub() Array.ForEach(presses, Sub(key) .MaskedTextBoxWlanMac.GetType.GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(.MaskedTextBoxWlanMac, {key})))
+                    Assert.Equal({False, True}, presses.Select(Function(key) key.SuppressKeyPress))
                     runner.UserSelect(.ComboBoxWlanMac, 1)
                     Assert.Equal("28:F0:76:12:34:56", runner.OnUi(Function() .MaskedTextBoxWlanMac.Text))
                     Assert.Equal("Editted", runner.OnUi(Function() .LabelWlanMac.Text))
