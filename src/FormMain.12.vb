@@ -433,10 +433,9 @@ Partial Public Class FormMain
       Dim reply As System.Net.NetworkInformation.PingReply
       Dim result As System.Net.IPHostEntry
 
-      time = Now()
-
       If m_NetworkAvailable Then
         result = Await System.Net.Dns.GetHostEntryAsync(url)
+        time = Now()
         reply = Await ping.SendPingAsync(result.AddressList(0), timeout)
 
         Select Case reply.Status
@@ -465,6 +464,9 @@ Partial Public Class FormMain
         Return "Except"
       End If
 
+    Finally
+      ping.Dispose()
+
     End Try
 
   End Function
@@ -482,7 +484,7 @@ Partial Public Class FormMain
     Try
       ' Download current deployment manifest
       Dim manifest As String
-      Dim code As String = "http://www.updates.example/mikrotikaid/publish/"
+      Dim code As String = "https://www.updates.example/mikrotikaid/publish/"
       manifest = Await m_WebClient.DownloadStringTaskAsync(code & "MikroTikAid.application")
       LogMessage(manifest)
 
@@ -512,7 +514,7 @@ Partial Public Class FormMain
         GoTo exit_update
       End If
       index += "version=""".Count
-      index1 = manifest.IndexOf(".0.0""", index)
+      index1 = manifest.IndexOf("""", index)
       Dim archives As String()
       archives = manifest.Substring(index, index1 - index).Split(".")
 

@@ -8,8 +8,9 @@ Public Class AboutTests
     End Function
 
     ''' <summary>
-    ''' Version asks the update server: the latest version, a format error, a new version (download,
-    ''' then the update step, which fails here), and a server that cannot be reached.
+    ''' Version asks the update server over HTTPS: the latest version (build and revision aside), a
+    ''' format error, a new version (download, then the update step, which fails here), and a server
+    ''' that cannot be reached.
     ''' </summary>
     <Fact>
     Public Sub VersionCheckReportsEachAnswerOfTheUpdateServer()
@@ -18,8 +19,8 @@ Public Class AboutTests
             With runner.Form
                 Assert.True(runner.WaitFor(Function() .ComboBoxInterface.SelectedIndex <> -1))
                 Assert.Equal("MikroTikAid - Version 1.0", runner.OnUi(Function() .ListBoxAboutDescription.Items(0)))
-                Using web As New WebServer(Updates)
-                    web.Pages(Manifest) = Deployment("1.0.0.0")
+                Using web As New WebServer(443, Updates)
+                    web.Pages(Manifest) = Deployment("1.0.1.0")
                     runner.Click(.ButtonAboutVersion)
                     Assert.Equal("MikroTikAid - Version Check", runner.AnswerMessageBox("OK"))
                     Assert.Equal("You have the latest version", runner.LastMessage)
