@@ -396,7 +396,7 @@ Partial Public Class FormMain
                 Else
                     ' Any status other than connected-to-ess marks the radio as not running for
                     ' this poll.
-                    m_ConnectRunning = "False"
+                    m_ConnectRunning = "false"
                 End If
             End If
         Next

@@ -185,7 +185,7 @@ Public Class WirelessTests
     End Sub
 
     ''' <summary>
-    ''' Over the API: the scan, the connect and the scan while connected.
+    ''' Over the API: the scan, the connect, the scan while connected and the drop.
     ''' </summary>
     <Fact>
     Public Sub ScanWhileConnectedKeepsUpdatingTheConnectedBand()
@@ -202,6 +202,10 @@ Public Class WirelessTests
                 Dim hits As Integer = CInt(Grid(runner, runner.ScanRow("2ghz", "Cafe Open"), 8))
                 runner.UserClick(runner.Form.CheckBoxScanBackground)
                 Assert.True(runner.WaitFor(Function() CInt(runner.Form.DataGridViewScan.Rows(runner.ScanRow("2ghz", "Cafe Open")).Cells(8).Value) >= hits + 2), runner.LogText)
+                SyncLock server.Router
+                    server.Router.Airwaves.RemoveAll(Function(ap) ap.Ssid = "Harbour Free")
+                End SyncLock
+                Assert.True(runner.WaitFor(Function() runner.Form.DataGridViewConnect.Rows(0).Cells(0).Value.ToString = "Connection Dropped"), runner.LogText)
             End Using
         Finally
             server.Stop()
