@@ -44,8 +44,9 @@ Partial Public Class FormMain
                 SearchUpdateNext()
                 ' Setting the last state equal to Process skips the Process initialisation on the
                 ' next update, so m_SearchRow is not reset to 0 and the row chosen by
-                ' SearchUpdateNext is kept.
-                m_SearchState = m_SearchStates.Process
+                ' SearchUpdateNext is kept. After the last row SearchUpdateNext has set Scan,
+                ' which is kept.
+                If m_SearchState = m_SearchStates.NextSsid Then m_SearchState = m_SearchStates.Process
                 m_SearchStateLast = m_SearchState
 
             Case m_SearchStates.Process
@@ -268,7 +269,7 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub DataGridViewNetworkRate_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridViewNetworkRate.CellClick
-        DataGridViewNetworkStatus.ClearSelection()
+        DataGridViewNetworkRate.ClearSelection()
     End Sub
 
     '######################################### Tab Control - Draw Item #########################################
@@ -371,9 +372,10 @@ Partial Public Class FormMain
             If Not .Document Is Nothing Then
                 Dim clickElement As HtmlElement = .Document.GetElementFromPoint(e.ClientMousePosition)
                 ' Clicking a submit button captures the current field values as a saved login for
-                ' this SSID and host, then reloads the test address.
+                ' this SSID and host; the page the form's post leads to is then checked as the test
+                ' address is.
                 If "submit" = clickElement.GetAttribute("type") Then
-                    If InternetLoginGet(InternetGetSsid(), .Url.Host) Then InternetNavigate(m_InternetStates.Navigate, "")
+                    If InternetLoginGet(InternetGetSsid(), .Url.Host) Then m_InternetState = m_InternetStates.Navigate
                 End If
             End If
         End With
@@ -423,13 +425,13 @@ Partial Public Class FormMain
                         Select Case m_InternetState
                             Case m_InternetStates.Navigate
                                 If CheckBoxInternetLogin.Checked Then
-                                    ' A saved login was submitted; the test address is reloaded in
-                                    ' Login state. Leaving here skips marking the page Blocked and
-                                    ' attaching the click handler. If the next load is still
-                                    ' redirected, it is reported as Login Failed.
+                                    ' A saved login was submitted; the page its post leads to is
+                                    ' checked in Login state. Leaving here skips marking the page
+                                    ' Blocked and attaching the click handler. If that page is not
+                                    ' the test address, it is reported as Login Failed.
                                     If InternetLoginSet(InternetGetSsid(), .Url.Host) Then
                                         m_InternetStatus = "Login"
-                                        InternetNavigate(m_InternetStates.Login, "")
+                                        m_InternetState = m_InternetStates.Login
                                         Exit Sub
                                     End If
                                 End If

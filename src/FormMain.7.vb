@@ -209,6 +209,7 @@ Partial Public Class FormMain
         WlanMacUpdate()
     End Sub
     Private Sub NetworkUpdate()
+        Dim state As m_NetworkStates
         With DataGridViewNetworkStatus.Rows(0)
             Select Case m_ConnectState
                 Case m_ConnectStates.Disconnected
@@ -237,9 +238,12 @@ Partial Public Class FormMain
                         End If
                     End If
             End Select
-            Select Case m_NetworkState
+            ' The state is taken once: a worker thread may set a new one while this runs, and that
+            ' one must still find its entry block on the next update.
+            state = m_NetworkState
+            Select Case state
                 Case m_NetworkStates.Disconnected
-                    If m_NetworkState <> m_NetworkStateLast Then
+                    If state <> m_NetworkStateLast Then
                         DataGridViewNetworkRate.Rows.Clear()
                         m_NetworkStatus = "Disconnected"
                         NetworkMessage(m_NetworkStatus)
@@ -248,7 +252,7 @@ Partial Public Class FormMain
                         NetworkStop()
                     End If
                 Case m_NetworkStates.Connecting
-                    If m_NetworkState <> m_NetworkStateLast Then
+                    If state <> m_NetworkStateLast Then
                         DataGridViewNetworkRate.Rows.Clear()
                         ' The network log is kept across connects during a search and cleared for
                         ' a manual connect.
@@ -259,20 +263,20 @@ Partial Public Class FormMain
                         NetworkStop()
                     End If
                 Case m_NetworkStates.Wlan
-                    If m_NetworkState <> m_NetworkStateLast Then
+                    If state <> m_NetworkStateLast Then
                         NetworkUpdateStatus("Local")
                         NetworkStop()
                     End If
                     NetworkUpdateGrid(True)
                 Case m_NetworkStates.Gateway
-                    If m_NetworkState <> m_NetworkStateLast Then
+                    If state <> m_NetworkStateLast Then
                         NetworkUpdateStatus("Gateway")
                         NetworkStop()
                         NetworkPingStart()
                     End If
                     NetworkUpdateGrid(True)
                 Case m_NetworkStates.Problem
-                    If m_NetworkState <> m_NetworkStateLast Then
+                    If state <> m_NetworkStateLast Then
                         NetworkUpdateStatus(m_NetworkStatus)
                     End If
                     NetworkUpdateGrid(True)
@@ -280,21 +284,21 @@ Partial Public Class FormMain
                 ' that check fails with anything but a 404, it sets Gateway again, and the ping
                 ' test restarts.
                 Case m_NetworkStates.Ping
-                    If m_NetworkState <> m_NetworkStateLast Then
+                    If state <> m_NetworkStateLast Then
                         NetworkUpdateStatus("Ping")
                         NetworkStop()
                         NetworkHttpStart()
                     End If
                     NetworkUpdateGrid(True)
                 Case m_NetworkStates.Blocked
-                    If m_NetworkState <> m_NetworkStateLast Then
+                    If state <> m_NetworkStateLast Then
                         NetworkUpdateStatus("Blocked")
                         ' Only on entering Blocked, navigation is started with an empty address.
                         InternetNavigate(m_InternetStates.Navigate, "")
                     End If
                     NetworkUpdateGrid(True)
                 Case m_NetworkStates.Internet
-                    If m_NetworkState <> m_NetworkStateLast Then
+                    If state <> m_NetworkStateLast Then
                         NetworkUpdateStatus("OK")
                     End If
                     NetworkUpdateGrid(True)
@@ -302,8 +306,8 @@ Partial Public Class FormMain
         End With
         ' The title changes only when the network state changes. Disconnected leaves the previous
         ' title in place.
-        If m_NetworkState <> m_NetworkStateLast Then
-            Select Case m_NetworkState
+        If state <> m_NetworkStateLast Then
+            Select Case state
                 Case m_NetworkStates.Connecting
                     Text = "MikroTikAid - Connecting"
                 Case m_NetworkStates.Disconnected
@@ -313,7 +317,7 @@ Partial Public Class FormMain
         End If
         ' The last state is recorded only at the end, so every once-per-state block above runs
         ' only on the tick the state changed.
-        m_NetworkStateLast = m_NetworkState
+        m_NetworkStateLast = state
     End Sub
     Private Sub NetworkUpdateStatus(ByVal status As String)
         m_NetworkStatus = status
@@ -438,7 +442,7 @@ Partial Public Class FormMain
                         If purpose = -1 Then
                             block = (indexUrl = -1)
                         Else
-                            block = (indexUrl > purpose)
+                            block = (indexUrl = -1 Or indexUrl > purpose)
                         End If
                         If block Then
                             status = "Webpage - Blocked - Url " & response.ResponseUri.ToString

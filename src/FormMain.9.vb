@@ -852,17 +852,17 @@ Partial Public Class FormMain
                         SearchGridAdd(scan)
                     Else
                         cell = .Rows(index).Cells(5)
-                        ' The tick is decided from the signal already in the row, before it is
-                        ' compared with this scan.
-                        If (CInt(cell.Value) >= m_SearchSignal) Then
-                            .Rows(index).Cells(0).Value = True
-                        End If
                         ' The row keeps the strongest signal seen, together with that scan's
                         ' previous value and color. For example, readings of 20 then 35 keep 35.
                         If (CInt(scan.Signal) > CInt(cell.Value)) Then
                             cell.Value = scan.Signal
                             .Rows(index).Cells(8).Value = scan.Previous
                             .Rows(index).Cells(9).Value = scan.Color
+                        End If
+                        ' The tick is decided from the strongest signal, after it is compared with
+                        ' this scan.
+                        If (CInt(cell.Value) >= m_SearchSignal) Then
+                            .Rows(index).Cells(0).Value = True
                         End If
                     End If
                 End If

@@ -21,7 +21,7 @@ Public Class NetworkTests
         Dim server As Server = FormRunner.StartRouter("127.0.0.31")
         Using web As New WebServer(Site, "portal.mikrotikaid-test.com")
             web.Pages(Site & "/") = "<html><body>OK</body></html>"
-            web.Pages("portal.mikrotikaid-test.com/") = "<html><body>Login</body></html>"
+            web.Pages("portal.mikrotikaid-test.com/login?from=wifi") = "<html><body>Login</body></html>"
             FormRunner.WriteSettings("127.0.0.31", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled",
                                      "[Network]", "Url=" & Site, "Timeout=2")
             Using runner As New FormRunner
@@ -40,7 +40,8 @@ Public Class NetworkTests
                     Assert.Equal(10, runner.OnUi(Function() .DataGridViewNetworkRate.RowCount))
                     Assert.True(runner.OnUi(Function() CDate(.DataGridViewNetworkRate.Rows(0).Cells(0).Value) > CDate(.DataGridViewNetworkRate.Rows(9).Cells(0).Value)))
 
-                    web.Redirects(Site) = "http://portal.mikrotikaid-test.com/"
+                    ' A page elsewhere whose query does not name the site.
+                    web.Redirects(Site) = "http://portal.mikrotikaid-test.com/login?from=wifi"
                     Assert.True(runner.WaitFor(Function() .Text = "MikroTikAid - Harbour Free - Blocked"), runner.LogText)
                     Assert.Equal(Color.FromArgb(255, 128, 128), runner.OnUi(Function() .DataGridViewScan.Rows(runner.ScanRow("2ghz", "Harbour Free")).Cells(0).Style.BackColor))
 
@@ -107,6 +108,9 @@ Public Class NetworkTests
     Public Sub SearchConnectsEachPublicNetworkAndAsksWhenInternetIsFound()
         Dim server As Server = FormRunner.StartRouter("127.0.0.34")
         server.Router.Airwaves.Add(New AccessPoint With {.Band = "2ghz", .Mac = "50:6F:9A:A0:00:09", .Ssid = "Dock Faint", .Channel = "2437/20/g", .Signal = -90, .Snr = 8})
+        ' One row for two access points: the faint one is scanned first, the row keeps the stronger.
+        server.Router.Airwaves.Add(New AccessPoint With {.Band = "2ghz", .Mac = "50:6F:9A:A0:00:07", .Ssid = "Dock Twin", .Channel = "2437/20/g", .Signal = -90, .Snr = 8})
+        server.Router.Airwaves.Add(New AccessPoint With {.Band = "2ghz", .Mac = "50:6F:9A:A0:00:08", .Ssid = "Dock Twin", .Channel = "2437/20/g", .Signal = -70, .Snr = 25})
         Using web As New WebServer(Site)
             web.Pages(Site & "/") = "<html><body>OK</body></html>"
             FormRunner.WriteSettings("127.0.0.34", True, "[Scan]", "Duration=1", "Band5=5GHz-Disabled",
@@ -116,12 +120,18 @@ Public Class NetworkTests
                     Assert.True(runner.WaitFor(Function() runner.ScanRow("2ghz", "Cafe Open") <> -1 And .ButtonConnect.Text = "Connect"), runner.LogText)
                     runner.Click(.ButtonSearch)
                     Assert.Equal("Stop", runner.OnUi(Function() .ButtonSearch.Text))
-                    ' Public networks at or above -85 only, strongest first: Harbour Free, then Cafe Open.
+                    ' Public networks at or above -85 only, strongest first: Harbour Free, Dock Twin, then Cafe Open.
                     Assert.Equal("Internet Found" & vbLf & vbLf & "Do you want to Continue Searching?", AnswerSearchDialog(runner, "Yes"))
                     Assert.Equal({"Harbour Free", "OK", "1"}, runner.OnUi(Function() {.DataGridViewSearch.Rows(0).Cells(3).Value, .DataGridViewSearch.Rows(0).Cells(8).Value, .DataGridViewSearch.Rows(0).Cells(7).Value}))
+                    AnswerSearchDialog(runner, "Yes")
+                    Assert.Equal({"Dock Twin", "OK"}, runner.OnUi(Function() {.DataGridViewSearch.Rows(1).Cells(3).Value, .DataGridViewSearch.Rows(1).Cells(8).Value}))
+                    ' Yes after the last row scans again at once and starts over at the strongest.
+                    Assert.True(runner.WaitFor(Function() CStr(.DataGridViewSearch.Rows(2).Cells(8).Value) = "OK"), runner.LogText)
+                    Assert.Equal("Cafe Open", runner.OnUi(Function() .DataGridViewSearch.Rows(2).Cells(3).Value))
+                    AnswerSearchDialog(runner, "Yes")
                     AnswerSearchDialog(runner, "No")
-                    Assert.Equal({"Cafe Open", "OK"}, runner.OnUi(Function() {.DataGridViewSearch.Rows(1).Cells(3).Value, .DataGridViewSearch.Rows(1).Cells(8).Value}))
-                    Assert.Equal({"Dock Faint", ""}, runner.OnUi(Function() {.DataGridViewSearch.Rows(2).Cells(3).Value, .DataGridViewSearch.Rows(2).Cells(7).Value}))
+                    Assert.DoesNotContain(runner.OnUi(Function() .ListBoxSearch.Items.Cast(Of String).ToList), Function(line) line.EndsWith("No Internet - Timeout"))
+                    Assert.Equal({"Dock Faint", ""}, runner.OnUi(Function() {.DataGridViewSearch.Rows(3).Cells(3).Value, .DataGridViewSearch.Rows(3).Cells(7).Value}))
                     Assert.True(runner.WaitFor(Function() .ButtonSearch.Text = "Start" And Not .ToolStripStatusLabelSearch.Visible))
                 End With
             End Using
