@@ -27,7 +27,7 @@ Partial Public Class FormMain
     End Function
 
     ' ============================================================
-    '  Set Band - New
+    '  Set Band
     ' ============================================================
     Private Function ProcessSetBand(band As String) As Boolean
         ' The cached band is only updated after the router accepts the change, so a failed set
@@ -43,7 +43,7 @@ Partial Public Class FormMain
     End Function
 
     ' ============================================================
-    '  Set Security Profile - New
+    '  Set Security Profile
     ' ============================================================
     Private Function ProcessSetSecurityProfile(password As String) As Boolean
         If m_Debug Then ThreadLogMessage("Set Security Profile")
@@ -54,7 +54,7 @@ Partial Public Class FormMain
     End Function
 
     ' ============================================================
-    '  Set Connect List - New
+    '  Set Connect List
     ' ============================================================
     Private Function ProcessSetConnectList(mac As String, ssid As String) As Boolean
         If m_Debug Then ThreadLogMessage("Set Connect List, Mac = " & mac)

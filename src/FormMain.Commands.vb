@@ -93,7 +93,7 @@ Partial Public Class FormMain
             End If
         Else
             ' Any other state, including None after a settings change, starts a new Connecting
-            ' attempt. The timeout at 74 is measured from this time.
+            ' attempt. The timeout check above is measured from this time.
             m_ConnectState = m_ConnectStates.Connecting
             m_ConnectTime = DateTime.Now()
         End If
@@ -682,7 +682,7 @@ Partial Public Class FormMain
 
     Private Function ProcessSetDns() As Boolean
         If m_Debug = True Then ThreadLogMessage("Set Dns")
-        ' Stored before the write. The re-read at 616 replaces it with whatever the device
+        ' Stored before the write. The re-read in ProcessGetDns replaces it with whatever the device
         ' reports.
         m_DnsServer = m_CommandDnsServer
         If m_Interface = m_Interfaces.Api Then

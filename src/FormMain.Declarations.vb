@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports System.Net
 Imports System.Threading
-Imports Library
+Imports MikroTikAid.Library
 Imports MikroTikAid.Common
 Imports MikroTikAid.General
 

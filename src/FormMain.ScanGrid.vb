@@ -1,8 +1,6 @@
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
-    Private n As Integer
-
 
     ''' <summary>
     ''' In MAC mode a row matches on band (column 0) and MAC (column 1), plus SSID (column 3) unless

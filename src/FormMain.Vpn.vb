@@ -5,7 +5,6 @@ Option Infer On
 Imports System.ComponentModel
 Imports System.IO
 Imports System.Net
-Imports MikroTikRouterOS
 
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
