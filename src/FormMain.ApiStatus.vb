@@ -348,7 +348,7 @@ Partial Public Class FormMain
         Return result
     End Function
     Private Function ApiGetScanLoop(rows As List(Of String), Optional command As String = "") As Boolean
-        Dim numbers As String = ""
+        Dim security As String = ""
         Dim address As String = ""
         Dim channel As String = ""
         Dim ssid As String = ""
@@ -379,9 +379,9 @@ Partial Public Class FormMain
             If row.IndexOf("!re") = -1 Then Continue For
             ' The privacy flag (RouterOS's P flag as a value) gives the security, "private" or
             ' "public", as the telnet scan reads it.
-            numbers = ""
-            m_Api.GetValue(row, "privacy", numbers)
-            numbers = If(numbers = "true", "private", "public")
+            security = ""
+            m_Api.GetValue(row, "privacy", security)
+            security = If(security = "true", "private", "public")
             If ApiCheckValue(row, "address", address) = False Then Return False
             If ApiCheckValue(row, "ssid", ssid) = False Then Return False
             If ApiCheckValue(row, "channel", channel) = False Then Return False
@@ -393,7 +393,7 @@ Partial Public Class FormMain
             ' and a repeat only refreshes signal, snr and time.
             found = ScanDataFindRow(m_ConnectBand, address, ssid)
             If found = -1 Then
-                ScanDataAdd(m_ConnectBand, address, ssid, channel, numbers, signal, snr, time)
+                ScanDataAdd(m_ConnectBand, address, ssid, channel, security, signal, snr, time)
             Else
                 ScanDataUpdate(found, signal, snr, time)
             End If

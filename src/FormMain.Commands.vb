@@ -211,15 +211,15 @@ Partial Public Class FormMain
     '****************************************
 
     Private Function ApiGetWireless() As Boolean
-        Dim sList As New List(Of String)
-        sList.Add("/interface/wireless/print")
-        sList.Add("=.proplist=disabled,running,band,ssid")
-        sList.Add("?name=wlan1")
-        Dim tag As String
-        tag = ApiSend(sList)
+        Dim commands As New List(Of String)
+        commands.Add("/interface/wireless/print")
+        commands.Add("=.proplist=disabled,running,band,ssid")
+        commands.Add("?name=wlan1")
+        Dim command As String
+        command = ApiSend(commands)
         For Each readLine As String In m_Api.Read
             If m_Debug = True Then ThreadLogMessage(readLine)
-            If ApiCheckTrap(readLine, tag) = False Then Return False
+            If ApiCheckTrap(readLine, command) = False Then Return False
             ' Only reply lines carrying "!re" hold data. Trap lines have already been rejected
             ' above.
             If readLine.IndexOf("!re") <> -1 Then
@@ -238,14 +238,14 @@ Partial Public Class FormMain
     End Function
 
     Private Function ApiGetDns() As Boolean
-        Dim sList As New List(Of String)
-        sList.Add("/ip/dns/print")
-        sList.Add("=.proplist=servers")
-        Dim tag As String
-        tag = ApiSend(sList)
+        Dim commands As New List(Of String)
+        commands.Add("/ip/dns/print")
+        commands.Add("=.proplist=servers")
+        Dim command As String
+        command = ApiSend(commands)
         For Each readLine As String In m_Api.Read
             If m_Debug = True Then ThreadLogMessage(readLine)
-            If ApiCheckTrap(readLine, tag) = False Then Return False
+            If ApiCheckTrap(readLine, command) = False Then Return False
             If readLine.IndexOf("!re") <> -1 Then
                 If ApiCheckValue(readLine, "servers", m_DnsServer) = False Then Return False
             End If
@@ -254,15 +254,15 @@ Partial Public Class FormMain
     End Function
 
     Private Function ApiGetRecommend() As Boolean
-        Dim sList As New List(Of String)
-        sList.Add("/interface/wireless/print")
-        sList.Add("=.proplist=channel-width,wireless-protocol,distance,station-roaming")
-        sList.Add("?name=wlan1")
-        Dim tag As String
-        tag = ApiSend(sList)
+        Dim commands As New List(Of String)
+        commands.Add("/interface/wireless/print")
+        commands.Add("=.proplist=channel-width,wireless-protocol,distance,station-roaming")
+        commands.Add("?name=wlan1")
+        Dim command As String
+        command = ApiSend(commands)
         For Each readLine As String In m_Api.Read
             If m_Debug = True Then ThreadLogMessage(readLine)
-            If ApiCheckTrap(readLine, tag) = False Then Return False
+            If ApiCheckTrap(readLine, command) = False Then Return False
             If readLine.IndexOf("!re") <> -1 Then
                 If ApiCheckValue(readLine, "channel-width", m_RecommendChannelWidth) = False Then Return False
                 If ApiCheckValue(readLine, "wireless-protocol", m_RecommendWirelessProtocol) = False Then Return False
@@ -275,15 +275,15 @@ Partial Public Class FormMain
     End Function
 
     Private Function ApiGetWlanMac() As Boolean
-        Dim sList As New List(Of String)
-        sList.Add("/interface/wireless/print")
-        sList.Add("=.proplist=mac-address")
-        sList.Add("?name=wlan1")
-        Dim tag As String
-        tag = ApiSend(sList)
+        Dim commands As New List(Of String)
+        commands.Add("/interface/wireless/print")
+        commands.Add("=.proplist=mac-address")
+        commands.Add("?name=wlan1")
+        Dim command As String
+        command = ApiSend(commands)
         For Each readLine As String In m_Api.Read
             If m_Debug = True Then ThreadLogMessage(readLine)
-            If ApiCheckTrap(readLine, tag) = False Then Return False
+            If ApiCheckTrap(readLine, command) = False Then Return False
             If readLine.IndexOf("!re") <> -1 Then
                 If ApiCheckValue(readLine, "mac-address", m_WlanMac) = False Then Return False
             End If
@@ -292,15 +292,15 @@ Partial Public Class FormMain
     End Function
 
     Private Function ApiGetTxPower() As Boolean
-        Dim sList As New List(Of String)
-        sList.Add("/interface/wireless/print")
-        sList.Add("=.proplist=tx-power-mode,frequency-mode,country,antenna-gain,tx-power")
-        sList.Add("?name=wlan1")
-        Dim tag As String
-        tag = ApiSend(sList)
+        Dim commands As New List(Of String)
+        commands.Add("/interface/wireless/print")
+        commands.Add("=.proplist=tx-power-mode,frequency-mode,country,antenna-gain,tx-power")
+        commands.Add("?name=wlan1")
+        Dim command As String
+        command = ApiSend(commands)
         For Each readLine As String In m_Api.Read
             If m_Debug = True Then ThreadLogMessage(readLine)
-            If ApiCheckTrap(readLine, tag) = False Then Return False
+            If ApiCheckTrap(readLine, command) = False Then Return False
             If readLine.IndexOf("!re") <> -1 Then
                 If ApiCheckValue(readLine, "tx-power-mode", m_TxPowerTxPowerMode) = False Then Return False
                 ' tx-power is read without a check, so its absence does not fail the call, unlike
@@ -315,14 +315,14 @@ Partial Public Class FormMain
     End Function
 
     Private Function ApiGetSystemLog() As Boolean
-        Dim sList As New List(Of String)
-        sList.Add("/log/print")
-        Dim tag As String
-        tag = ApiSend(sList)
+        Dim commands As New List(Of String)
+        commands.Add("/log/print")
+        Dim command As String
+        command = ApiSend(commands)
         Dim logData As String = ""
         For Each readLine As String In m_Api.Read
             ' Trap lines are logged even when debug is off, so a failed log read is still visible.
-            If ApiCheckTrap(readLine, tag) = False Then
+            If ApiCheckTrap(readLine, command) = False Then
                 ThreadLogMessage(readLine)
                 Return False
             End If
@@ -335,7 +335,7 @@ Partial Public Class FormMain
                 ' The first entry is prefixed with the command path. With no entries, an empty
                 ' message is logged.
                 If logData = "" Then
-                    logData = sList(0) & vbLf & readLine
+                    logData = commands(0) & vbLf & readLine
                 Else
                     logData &= vbLf & readLine
                 End If
@@ -347,13 +347,13 @@ Partial Public Class FormMain
     End Function
 
     Private Function ApiGetSystemVersion() As Boolean
-        Dim sList As New List(Of String)
-        sList.Add("/system/package/print")
-        Dim tag As String
-        tag = ApiSend(sList)
+        Dim commands As New List(Of String)
+        commands.Add("/system/package/print")
+        Dim command As String
+        command = ApiSend(commands)
         For Each readLine As String In m_Api.Read
             If m_Debug = True Then ThreadLogMessage(readLine)
-            If ApiCheckTrap(readLine, tag) = False Then Return False
+            If ApiCheckTrap(readLine, command) = False Then Return False
             If readLine.IndexOf("!re") <> -1 Then
                 ' Each package reply overwrites the version, so the last package listed wins.
                 If ApiCheckValue(readLine, "version", m_SystemVersion) = False Then Return False
@@ -363,18 +363,17 @@ Partial Public Class FormMain
     End Function
 
     Private Function ApiGetConnect() As Boolean
-        Dim sList As New List(Of String)
-        sList.Clear()
-        sList.Add("/interface/wireless/monitor")
-        sList.Add("=.id=wlan1")
+        Dim commands As New List(Of String)
+        commands.Add("/interface/wireless/monitor")
+        commands.Add("=.id=wlan1")
         ' once=yes makes monitor return a single snapshot, so the read loop ends instead of
         ' streaming.
-        sList.Add("=once=yes")
-        Dim tag As String
-        tag = ApiSend(sList)
+        commands.Add("=once=yes")
+        Dim command As String
+        command = ApiSend(commands)
         For Each readLine As String In m_Api.Read
             If m_Debug = True Then ThreadLogMessage(readLine)
-            If ApiCheckTrap(readLine, tag) = False Then Return False
+            If ApiCheckTrap(readLine, command) = False Then Return False
             If readLine.IndexOf("!re") <> -1 Then
                 If ApiCheckValue(readLine, "status", m_ConnectStatus) = False Then Return False
                 If m_ConnectStatus = "connected-to-ess" Then

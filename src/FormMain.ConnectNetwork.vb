@@ -351,8 +351,8 @@ Partial Public Class FormMain
         Dim pingOptions As New System.Net.NetworkInformation.PingOptions
         pingOptions.DontFragment = True
         ' The payload is 32 ASCII bytes, and DontFragment is set so the probe is not split.
-        Dim pingDataData As String = "12345678901234567890123456789012"
-        Dim pingDataBuffer As Byte() = System.Text.Encoding.ASCII.GetBytes(pingDataData)
+        Dim pingData As String = "12345678901234567890123456789012"
+        Dim pingDataBuffer As Byte() = System.Text.Encoding.ASCII.GetBytes(pingData)
         ' m_NetworkTimeout is in seconds. Both the ping timeout and the retry interval use it.
         Dim pingTimeout As Integer = 1000 * m_NetworkTimeout
         Dim timer As DateTime
@@ -437,12 +437,12 @@ Partial Public Class FormMain
                     If status = "OK" Then
                         Dim block As Boolean = False
                         Dim responseUri As String = response.ResponseUri.ToString
-                        Dim purpose As Integer = responseUri.IndexOf("?")
+                        Dim query As Integer = responseUri.IndexOf("?")
                         Dim indexUrl As Integer = responseUri.IndexOf(m_NetworkUrl)
-                        If purpose = -1 Then
+                        If query = -1 Then
                             block = (indexUrl = -1)
                         Else
-                            block = (indexUrl = -1 Or indexUrl > purpose)
+                            block = (indexUrl = -1 Or indexUrl > query)
                         End If
                         If block Then
                             status = "Webpage - Blocked - Url " & response.ResponseUri.ToString

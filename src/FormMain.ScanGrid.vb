@@ -250,8 +250,8 @@ Partial Public Class FormMain
         Dim i_PublicCount As Integer
         Dim l_Scan As List(Of m_ScanData)
         Dim i_Index As Integer
-        Dim i_mD As Integer
-        Dim i_mG As Integer
+        Dim i_Age As Integer
+        Dim i_GridRow As Integer
         Dim b_Set As Boolean
         Dim i_Hits As Integer
         Dim trys As Integer
@@ -332,7 +332,7 @@ Partial Public Class FormMain
                 i_5ghz += 1
             End If
             'searches for existing match in grid (band+mac+ssid+security or band+ssid) add row if required (at end)
-            i_mG = ScanGridFindRow(l_Scan(i_Index).Band, l_Scan(i_Index).Mac, l_Scan(i_Index).Ssid, l_Scan(i_Index).Security)
+            i_GridRow = ScanGridFindRow(l_Scan(i_Index).Band, l_Scan(i_Index).Mac, l_Scan(i_Index).Ssid, l_Scan(i_Index).Security)
             'row not shown by default
             b_Show = False
             ' In MAC mode each row is one band+mac entry, so an aged entry's row is removed at
@@ -340,31 +340,31 @@ Partial Public Class FormMain
             If m_ConnectByMac = True Then
                 'connected by Mac name - forget old
                 'add row if required or update if already in grid
-                If i_mG = -1 Then
+                If i_GridRow = -1 Then
                     'add row - sort and autosize at end (later)
-                    i_mG = ScanGridAdd(l_Scan(i_Index))
+                    i_GridRow = ScanGridAdd(l_Scan(i_Index))
                     'show row
                     b_Show = True
                 Else
                     'forget old scan
-                    i_mD = CInt(DateDiff(DateInterval.Second, l_Scan(i_Index).Last, m_ScanTime))
+                    i_Age = CInt(DateDiff(DateInterval.Second, l_Scan(i_Index).Last, m_ScanTime))
                     'remove if too old
-                    If i_mD > m_ScanForgetLast Then
+                    If i_Age > m_ScanForgetLast Then
                         'remove in scan data
                         l_Scan.RemoveAt(i_Index)
                         'remove in grid
-                        Me.DataGridViewScan.Rows.RemoveAt(i_mG)
+                        Me.DataGridViewScan.Rows.RemoveAt(i_GridRow)
                     Else
                         'show row
                         b_Show = True
                         'update grid for connected band (but not scan data)
                         If s_Band = scanBand Then
                             'update data
-                            With Me.DataGridViewScan.Rows(i_mG)
+                            With Me.DataGridViewScan.Rows(i_GridRow)
                                 .Cells(6).Value = l_Scan(i_Index).Signal
                                 .Cells(7).Value = l_Scan(i_Index).Snr
                                 .Cells(8).Value = l_Scan(i_Index).Hits.ToString
-                                .Cells(9).Value = FormatTime(i_mD)
+                                .Cells(9).Value = FormatTime(i_Age)
                                 'don't change background, or channel
                                 If l_Scan(i_Index).Trys = 0 Then
                                     .Cells(10).Value = ""
@@ -382,23 +382,23 @@ Partial Public Class FormMain
                     'no ssid - remove
                     l_Scan.RemoveAt(i_Index)
 
-                ElseIf i_mG = -1 Then
+                ElseIf i_GridRow = -1 Then
                     'not in grid - add
-                    i_mG = ScanGridAdd(l_Scan(i_Index))
+                    i_GridRow = ScanGridAdd(l_Scan(i_Index))
                     b_Show = True
                 Else
                     'already in datagrid
-                    i_mD = CInt(DateDiff(DateInterval.Second, l_Scan(i_Index).Last, m_ScanTime))
+                    i_Age = CInt(DateDiff(DateInterval.Second, l_Scan(i_Index).Last, m_ScanTime))
 
                     'forget old scan
-                    If i_mD > m_ScanForgetLast Then
+                    If i_Age > m_ScanForgetLast Then
                         'forget
                         l_Scan.RemoveAt(i_Index)
                         'remove from scan grid after loop
                     Else
                         'show row
                         b_Show = True
-                        With Me.DataGridViewScan.Rows(i_mG)
+                        With Me.DataGridViewScan.Rows(i_GridRow)
                             ' Only the connected band refreshes a row, and only from an entry at
                             ' least as recent as cell 13 (the newest Last seen). A stale duplicate
                             ' cannot set the row back. Signal and SNR are only ever raised, so the
@@ -408,7 +408,7 @@ Partial Public Class FormMain
                                 'if datascan mac was seen last -> grid data with the signal and counts
                                 If System.DateTime.Compare(l_Scan(i_Index).Last, CDate(.Cells(13).Value)) >= 0 Then
                                     'seen last or equal - update data
-                                    .Cells(9).Value = FormatTime(i_mD)
+                                    .Cells(9).Value = FormatTime(i_Age)
                                     .Cells(13).Value = l_Scan(i_Index).Last
                                     'update datagrid from datascan if greater signal strength
                                     If CInt(l_Scan(i_Index).Signal) > CInt(.Cells(6).Value.ToString) Then
@@ -438,7 +438,7 @@ Partial Public Class FormMain
                                     End If
                                 Else
                                     'last not seen - only update time
-                                    .Cells(9).Value = FormatTime(i_mD)
+                                    .Cells(9).Value = FormatTime(i_Age)
                                 End If
                             End If
                             'add scan to grid
@@ -473,7 +473,7 @@ Partial Public Class FormMain
                         b_Set = False
                     End If
                 End If
-                Me.DataGridViewScan.Rows(i_mG).Visible = b_Set
+                Me.DataGridViewScan.Rows(i_GridRow).Visible = b_Set
             End If
         Next
         l_Scan = Nothing

@@ -636,9 +636,9 @@ Partial Public Class FormMain
                         If wait Then
                             cell.Style.BackColor = Color.Red
                             grid.ClearSelection()
-                            Dim defalut As String = InputBox("Please enter a valid text string.", "MikroTikAid - " & grid.Tag.ToString, "?")
-                            If defalut = "" Then defalut = "?"
-                            cell.Value = defalut
+                            Dim entry As String = InputBox("Please enter a valid text string.", "MikroTikAid - " & grid.Tag.ToString, "?")
+                            If entry = "" Then entry = "?"
+                            cell.Value = entry
                             cell.Style.BackColor = grid.BackgroundColor
                         Else
                             SetError(grid.Tag.ToString & " - Blank Entry (" & row & "," & column & ")")

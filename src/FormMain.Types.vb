@@ -515,12 +515,12 @@ Partial Public Class FormMain
       End If
       index += "version=""".Count
       index1 = manifest.IndexOf("""", index)
-      Dim archives As String()
-      archives = manifest.Substring(index, index1 - index).Split(".")
+      Dim version As String()
+      version = manifest.Substring(index, index1 - index).Split(".")
 
-      ' Compare archives to My.Application.Info.Version
-      If My.Application.Info.Version.Major > CInt(archives(0)) Or
-         My.Application.Info.Version.Major = CInt(archives(0)) And My.Application.Info.Version.Minor >= CInt(archives(1)) Then
+      ' Compare version to My.Application.Info.Version
+      If My.Application.Info.Version.Major > CInt(version(0)) Or
+         My.Application.Info.Version.Major = CInt(version(0)) And My.Application.Info.Version.Minor >= CInt(version(1)) Then
         message = "You have the latest version"
         GoTo exit_update
       End If

@@ -135,9 +135,9 @@ Partial Public Class FormMain
             ' gives 6 and 40. A version string that fails to split or parse falls through to the
             ' prompt.
             verlist = m_SystemVersion.Split(".".ToCharArray())
-            Dim val0 As Double = Val(verlist(0))
-            Dim val1 As Double = Val(verlist(1))
-            If (val0 = 6) And (val1 >= 40) Then
+            Dim major As Double = Val(verlist(0))
+            Dim minor As Double = Val(verlist(1))
+            If (major = 6) And (minor >= 40) Then
                 Exit Sub
             End If
         Catch ex As Exception
@@ -405,7 +405,7 @@ Partial Public Class FormMain
             ThreadLogMessage(response)
         End If
         'parse
-        Dim n As Integer
+        Dim number As Integer
         ' Each line of the terse listing is checked, from the last one down to index 1. Index 0 is
         ' never examined, and the trailing empty entry left by the final line feed never matches.
         Dim ListLines() As String = response.Split(CType(vbLf, Char))
@@ -415,8 +415,8 @@ Partial Public Class FormMain
             If Not (ListLines(indx).IndexOf(checkItem) = -1) Then
                 ' The item number is taken from the first two characters of the matching line, for
                 ' example " 3" gives 3.
-                n = CType(ListLines(indx).Substring(0, 2), Integer)
-                response = TelnetSendCommand(removeCommand & n)
+                number = CType(ListLines(indx).Substring(0, 2), Integer)
+                response = TelnetSendCommand(removeCommand & number)
                 If (m_Debug) Then
                     ThreadLogMessage(response)
                 End If
