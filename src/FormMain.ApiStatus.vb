@@ -768,8 +768,8 @@ Partial Public Class FormMain
     Private Sub ScanGridSetInvalid()
         With DataGridViewScan
             For row As Integer = 0 To .RowCount - 1
-                ' Column 9 holds the age since each row was last seen, and it is blanked here.
-                .Rows(row).Cells(9).Value = ""
+                ' The Last column holds the age since each row was last seen, and it is blanked here.
+                .Rows(row).Cells(m_ScanGridCols.Last).Value = ""
             Next
         End With
     End Sub
@@ -778,9 +778,9 @@ Partial Public Class FormMain
         With DataGridViewScan
             For row As Integer = 0 To .RowCount - 1
                 ' With public-only on, rows whose security column reads "private" are hidden.
-                ' Column 5 must hold a value.
+                ' The Security column must hold a value.
                 If m_ScanPublic AndAlso
-                   .Rows(row).Cells(5).Value.ToString = "private" Then
+                   .Rows(row).Cells(m_ScanGridCols.Security).Value.ToString = "private" Then
                     .Rows(row).Visible = False
                 Else
                     .Rows(row).Visible = True
@@ -806,20 +806,20 @@ Partial Public Class FormMain
         With DataGridViewScan
             row = .Rows.Add
             With .Rows(row)
-                Library.GridViewSetText(.Cells(0), data.Band)
-                Library.GridViewSetText(.Cells(1), data.Mac)
-                Library.GridViewSetText(.Cells(2), "1", DataGridViewContentAlignment.MiddleRight)
-                Library.GridViewSetText(.Cells(3), data.Ssid)
-                Library.GridViewSetText(.Cells(4), data.Channel)
-                Library.GridViewSetText(.Cells(5), data.Security)
-                Library.GridViewSetText(.Cells(6), data.Signal, DataGridViewContentAlignment.MiddleRight)
-                Library.GridViewSetText(.Cells(7), data.Snr, DataGridViewContentAlignment.MiddleRight)
-                Library.GridViewSetText(.Cells(8), data.Hits.ToString, DataGridViewContentAlignment.MiddleRight)
-                ' The age is measured against m_ScanTime. Column 13 keeps that raw time for later
+                Library.GridViewSetText(.Cells(m_ScanGridCols.Band), data.Band)
+                Library.GridViewSetText(.Cells(m_ScanGridCols.Mac), data.Mac)
+                Library.GridViewSetText(.Cells(m_ScanGridCols.Bss), "1", DataGridViewContentAlignment.MiddleRight)
+                Library.GridViewSetText(.Cells(m_ScanGridCols.Ssid), data.Ssid)
+                Library.GridViewSetText(.Cells(m_ScanGridCols.Channel), data.Channel)
+                Library.GridViewSetText(.Cells(m_ScanGridCols.Security), data.Security)
+                Library.GridViewSetText(.Cells(m_ScanGridCols.Signal), data.Signal, DataGridViewContentAlignment.MiddleRight)
+                Library.GridViewSetText(.Cells(m_ScanGridCols.Snr), data.Snr, DataGridViewContentAlignment.MiddleRight)
+                Library.GridViewSetText(.Cells(m_ScanGridCols.Hits), data.Hits.ToString, DataGridViewContentAlignment.MiddleRight)
+                ' The age is measured against m_ScanTime. The Time column keeps that raw time for later
                 ' age updates.
-                Library.GridViewSetText(.Cells(9), FormatTime(data.Last, m_ScanTime), DataGridViewContentAlignment.MiddleRight)
-                Library.GridViewSetText(.Cells(10), "", DataGridViewContentAlignment.MiddleRight)
-                .Cells(13).Value = m_ScanTime
+                Library.GridViewSetText(.Cells(m_ScanGridCols.Last), FormatTime(data.Last, m_ScanTime), DataGridViewContentAlignment.MiddleRight)
+                Library.GridViewSetText(.Cells(m_ScanGridCols.Trys), "", DataGridViewContentAlignment.MiddleRight)
+                .Cells(m_ScanGridCols.Time).Value = m_ScanTime
                 ' Clears selection so the new row is not shown as selected.
                 For Each cell As DataGridViewCell In .Cells
                     cell.Selected = False

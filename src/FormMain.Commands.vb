@@ -509,8 +509,8 @@ Partial Public Class FormMain
         ButtonDnsCheck.Enabled = enabled
         ButtonDnsSet.Enabled = enabled
         ComboBoxDnsServer.Enabled = enabled
-        ' The manual DNS box is usable only when the fourth combo entry (index 3) is selected.
-        TextBoxDnsServer.Enabled = enabled = True And ComboBoxDnsServer.SelectedIndex = 3
+        ' The manual DNS box is usable only when the Other combo entry is selected.
+        TextBoxDnsServer.Enabled = enabled = True And ComboBoxDnsServer.SelectedIndex = m_DnsServerNames.Other
         DataGridViewScan.Enabled = enabled
         GroupBoxScan.Enabled = enabled = True And m_Search = False
         ComboBoxScanSortOrder.Enabled = enabled = True And m_Search = False
@@ -526,12 +526,12 @@ Partial Public Class FormMain
             ' The target always comes from row 0 of the connect grid. The cell indexes must match
             ' that grid's column order.
             Dim connectRow As DataGridViewRow = DataGridViewConnect.Rows(0)
-            m_CommandBand = connectRow.Cells(1).Value.ToString
-            m_CommandChannel = connectRow.Cells(4).Value.ToString
-            m_CommandMac = connectRow.Cells(2).Value.ToString
-            m_CommandSsid = connectRow.Cells(3).Value.ToString
-            m_CommandSecurity = connectRow.Cells(11).Value.ToString
-            m_CommandPassword = connectRow.Cells(5).Value.ToString
+            m_CommandBand = connectRow.Cells(m_ConnectGridCols.Band).Value.ToString
+            m_CommandChannel = connectRow.Cells(m_ConnectGridCols.Channel).Value.ToString
+            m_CommandMac = connectRow.Cells(m_ConnectGridCols.Mac).Value.ToString
+            m_CommandSsid = connectRow.Cells(m_ConnectGridCols.Ssid).Value.ToString
+            m_CommandSecurity = connectRow.Cells(m_ConnectGridCols.Security).Value.ToString
+            m_CommandPassword = connectRow.Cells(m_ConnectGridCols.Password).Value.ToString
             connectRow = Nothing
         End If
 

@@ -16,26 +16,26 @@ Partial Public Class FormMain
             Select Case m_ConnectState
                 Case m_ConnectStates.Connected
                     If m_ConnectState <> m_ConnectStateLast Then
-                        .Columns(0).Visible = True
-                        .Columns(1).Visible = False
-                        .Columns(2).Visible = True
-                        .Columns(3).Visible = True
-                        .Columns(4).Visible = True
-                        .Columns(5).Visible = False
-                        .Columns(6).Visible = True
-                        .Columns(7).Visible = True
-                        .Columns(8).Visible = True
-                        .Columns(9).Visible = True
-                        .Columns(10).Visible = True
-                        .Columns(11).Visible = False
-                        .Columns(12).Visible = True
-                        .Columns(13).Visible = True
+                        .Columns(m_ConnectGridCols.Status).Visible = True
+                        .Columns(m_ConnectGridCols.Band).Visible = False
+                        .Columns(m_ConnectGridCols.Mac).Visible = True
+                        .Columns(m_ConnectGridCols.Ssid).Visible = True
+                        .Columns(m_ConnectGridCols.Channel).Visible = True
+                        .Columns(m_ConnectGridCols.Password).Visible = False
+                        .Columns(m_ConnectGridCols.Signal).Visible = True
+                        .Columns(m_ConnectGridCols.Snr).Visible = True
+                        .Columns(m_ConnectGridCols.Quality).Visible = True
+                        .Columns(m_ConnectGridCols.TxRate).Visible = True
+                        .Columns(m_ConnectGridCols.RxRate).Visible = True
+                        .Columns(m_ConnectGridCols.Security).Visible = False
+                        .Columns(m_ConnectGridCols.Authenticate).Visible = True
+                        .Columns(m_ConnectGridCols.Protocol).Visible = True
                         ' The scan grid shows MAC and channel columns when connecting by MAC, and
-                        ' hides column 2 in that case.
-                        DataGridViewScan.Columns(2).Visible = Not m_ConnectByMac
-                        DataGridViewScan.Columns(1).Visible = m_ConnectByMac
-                        DataGridViewScan.Columns(4).Visible = m_ConnectByMac
-                        DataGridViewScan.Columns(7).Visible = False
+                        ' hides the Bss column in that case.
+                        DataGridViewScan.Columns(m_ScanGridCols.Bss).Visible = Not m_ConnectByMac
+                        DataGridViewScan.Columns(m_ScanGridCols.Mac).Visible = m_ConnectByMac
+                        DataGridViewScan.Columns(m_ScanGridCols.Channel).Visible = m_ConnectByMac
+                        DataGridViewScan.Columns(m_ScanGridCols.Snr).Visible = False
                         ButtonConnect.Text = "Disconnect"
                         CommandEnabled(True)
                         ComboBoxScanBand2.Enabled = False
@@ -73,47 +73,47 @@ Partial Public Class FormMain
                         m_NetworkStateLast = m_NetworkStates.None
                     End If
                     With .Rows(0)
-                        GridViewSetText(.Cells(0), m_ConnectStatus)
-                        GridViewSetText(.Cells(1), m_ConnectBand)
-                        GridViewSetText(.Cells(2), m_ConnectMac)
-                        GridViewSetText(.Cells(4), m_ConnectChannel)
-                        GridViewSetText(.Cells(3), m_ConnectSsid)
-                        GridViewSetText(.Cells(6), m_ConnectSignal, DataGridViewContentAlignment.MiddleRight)
-                        GridViewSetText(.Cells(7), m_ConnectSnr, DataGridViewContentAlignment.MiddleRight)
-                        GridViewSetText(.Cells(8), m_ConnectQuality, DataGridViewContentAlignment.MiddleRight)
-                        GridViewSetText(.Cells(9), m_ConnectTxRate, DataGridViewContentAlignment.MiddleRight)
-                        GridViewSetText(.Cells(10), m_ConnectRxRate, DataGridViewContentAlignment.MiddleRight)
-                        GridViewSetText(.Cells(11), m_ConnectSecurity)
-                        GridViewSetText(.Cells(12), m_ConnectAuthenticate)
-                        GridViewSetText(.Cells(13), m_ConnectProtocol)
+                        GridViewSetText(.Cells(m_ConnectGridCols.Status), m_ConnectStatus)
+                        GridViewSetText(.Cells(m_ConnectGridCols.Band), m_ConnectBand)
+                        GridViewSetText(.Cells(m_ConnectGridCols.Mac), m_ConnectMac)
+                        GridViewSetText(.Cells(m_ConnectGridCols.Channel), m_ConnectChannel)
+                        GridViewSetText(.Cells(m_ConnectGridCols.Ssid), m_ConnectSsid)
+                        GridViewSetText(.Cells(m_ConnectGridCols.Signal), m_ConnectSignal, DataGridViewContentAlignment.MiddleRight)
+                        GridViewSetText(.Cells(m_ConnectGridCols.Snr), m_ConnectSnr, DataGridViewContentAlignment.MiddleRight)
+                        GridViewSetText(.Cells(m_ConnectGridCols.Quality), m_ConnectQuality, DataGridViewContentAlignment.MiddleRight)
+                        GridViewSetText(.Cells(m_ConnectGridCols.TxRate), m_ConnectTxRate, DataGridViewContentAlignment.MiddleRight)
+                        GridViewSetText(.Cells(m_ConnectGridCols.RxRate), m_ConnectRxRate, DataGridViewContentAlignment.MiddleRight)
+                        GridViewSetText(.Cells(m_ConnectGridCols.Security), m_ConnectSecurity)
+                        GridViewSetText(.Cells(m_ConnectGridCols.Authenticate), m_ConnectAuthenticate)
+                        GridViewSetText(.Cells(m_ConnectGridCols.Protocol), m_ConnectProtocol)
                     End With
                 Case m_ConnectStates.Connecting
                     If m_ConnectState <> m_ConnectStateLast Then
-                        .Columns(0).Visible = True
-                        .Columns(1).Visible = True
-                        .Columns(2).Visible = m_ConnectByMac
-                        .Columns(3).Visible = True
-                        .Columns(4).Visible = m_ConnectByMac
+                        .Columns(m_ConnectGridCols.Status).Visible = True
+                        .Columns(m_ConnectGridCols.Band).Visible = True
+                        .Columns(m_ConnectGridCols.Mac).Visible = m_ConnectByMac
+                        .Columns(m_ConnectGridCols.Ssid).Visible = True
+                        .Columns(m_ConnectGridCols.Channel).Visible = m_ConnectByMac
                         ' The password column appears only for private networks.
-                        .Columns(5).Visible = (m_ConnectSecurity = "private")
-                        .Columns(6).Visible = False
-                        .Columns(7).Visible = False
-                        .Columns(8).Visible = False
-                        .Columns(9).Visible = False
-                        .Columns(10).Visible = False
-                        .Columns(11).Visible = False
-                        .Columns(12).Visible = False
-                        .Columns(13).Visible = False
+                        .Columns(m_ConnectGridCols.Password).Visible = (m_ConnectSecurity = "private")
+                        .Columns(m_ConnectGridCols.Signal).Visible = False
+                        .Columns(m_ConnectGridCols.Snr).Visible = False
+                        .Columns(m_ConnectGridCols.Quality).Visible = False
+                        .Columns(m_ConnectGridCols.TxRate).Visible = False
+                        .Columns(m_ConnectGridCols.RxRate).Visible = False
+                        .Columns(m_ConnectGridCols.Security).Visible = False
+                        .Columns(m_ConnectGridCols.Authenticate).Visible = False
+                        .Columns(m_ConnectGridCols.Protocol).Visible = False
                         ButtonConnect.Text = "Cancel"
                         CommandEnabled(True)
                         ComboBoxConnectBy.Enabled = False
                         ComboBoxConnectSortOrder.Enabled = False
                         With .Rows(0)
-                            GridViewSetText(.Cells(1), m_ConnectBand)
-                            GridViewSetText(.Cells(2), m_ConnectMac)
-                            GridViewSetText(.Cells(3), m_ConnectSsid)
-                            GridViewSetText(.Cells(4), m_ConnectChannel)
-                            GridViewSetText(.Cells(5), m_ConnectPassword)
+                            GridViewSetText(.Cells(m_ConnectGridCols.Band), m_ConnectBand)
+                            GridViewSetText(.Cells(m_ConnectGridCols.Mac), m_ConnectMac)
+                            GridViewSetText(.Cells(m_ConnectGridCols.Ssid), m_ConnectSsid)
+                            GridViewSetText(.Cells(m_ConnectGridCols.Channel), m_ConnectChannel)
+                            GridViewSetText(.Cells(m_ConnectGridCols.Password), m_ConnectPassword)
                         End With
                         ' The try counter is raised once per entry into Connecting, because this
                         ' block runs only on the tick the state changes. The lock covers the
@@ -127,7 +127,7 @@ Partial Public Class FormMain
                             ' well, because grid order and list order need not match. If the row
                             ' is missing, only the stored count changes.
                             index = ScanGridFindRow(m_ConnectBand, m_ConnectMac, m_ConnectSsid, m_ConnectSecurity)
-                            If index <> -1 Then DataGridViewScan.Rows(index).Cells(10).Value = trys.ToString
+                            If index <> -1 Then DataGridViewScan.Rows(index).Cells(m_ScanGridCols.Trys).Value = trys.ToString
                         End If
                         ScanDataUnlock()
                         ComboBoxScanBand2.Enabled = False
@@ -144,27 +144,27 @@ Partial Public Class FormMain
                         End If
                         SetState("Connecting", False, ConnectColor())
                     End If
-                    GridViewSetText(.Rows(0).Cells(0), m_ConnectStatus)
+                    GridViewSetText(.Rows(0).Cells(m_ConnectGridCols.Status), m_ConnectStatus)
                     ' Whole seconds since m_ConnectTime, refreshed every tick while connecting.
                     ' For example, a connect started 12 seconds ago shows "Searching - 12".
                     Dim secs As Long = DateDiff(DateInterval.Second, m_ConnectTime, Now)
                     SetStatus("Searching - " & secs, False, False)
                 Case m_ConnectStates.Disconnected
                     If m_ConnectState <> m_ConnectStateLast Then
-                        .Columns(0).Visible = True
-                        .Columns(1).Visible = True
-                        .Columns(2).Visible = m_ConnectByMac
-                        .Columns(3).Visible = True
-                        .Columns(4).Visible = m_ConnectByMac
-                        .Columns(5).Visible = (m_ConnectSecurity = "private")
-                        .Columns(6).Visible = False
-                        .Columns(7).Visible = False
-                        .Columns(8).Visible = False
-                        .Columns(9).Visible = False
-                        .Columns(10).Visible = False
-                        .Columns(11).Visible = False
-                        .Columns(12).Visible = False
-                        .Columns(13).Visible = False
+                        .Columns(m_ConnectGridCols.Status).Visible = True
+                        .Columns(m_ConnectGridCols.Band).Visible = True
+                        .Columns(m_ConnectGridCols.Mac).Visible = m_ConnectByMac
+                        .Columns(m_ConnectGridCols.Ssid).Visible = True
+                        .Columns(m_ConnectGridCols.Channel).Visible = m_ConnectByMac
+                        .Columns(m_ConnectGridCols.Password).Visible = (m_ConnectSecurity = "private")
+                        .Columns(m_ConnectGridCols.Signal).Visible = False
+                        .Columns(m_ConnectGridCols.Snr).Visible = False
+                        .Columns(m_ConnectGridCols.Quality).Visible = False
+                        .Columns(m_ConnectGridCols.TxRate).Visible = False
+                        .Columns(m_ConnectGridCols.RxRate).Visible = False
+                        .Columns(m_ConnectGridCols.Security).Visible = False
+                        .Columns(m_ConnectGridCols.Authenticate).Visible = False
+                        .Columns(m_ConnectGridCols.Protocol).Visible = False
                         ' The message depends on the state being left. Leaving Connecting means
                         ' the link never came up. Leaving Dropped means it was lost. From any
                         ' other state the previous status text is kept.
@@ -177,20 +177,20 @@ Partial Public Class FormMain
                                 If m_Search = False Then Beep()
                                 ' When connecting by MAC, the SSID cell is put back to the
                                 ' commanded SSID.
-                                If m_ConnectByMac Then GridViewSetText(.Rows(0).Cells(3), m_CommandSsid)
+                                If m_ConnectByMac Then GridViewSetText(.Rows(0).Cells(m_ConnectGridCols.Ssid), m_CommandSsid)
                             Case m_ConnectStates.Dropped
                                 m_ConnectStatus = "Connection Dropped"
                                 SetStatus(m_ConnectStatus, (m_Debug Or Not (m_Search)), False)
                                 ScanSetPrevious("Dropped", ConnectColor())
                                 If m_Search = False Then Beep()
                         End Select
-                        GridViewSetText(.Rows(0).Cells(0), m_ConnectStatus)
+                        GridViewSetText(.Rows(0).Cells(m_ConnectGridCols.Status), m_ConnectStatus)
                         ButtonConnect.Text = "Connect"
                         CommandEnabled(True)
-                        DataGridViewScan.Columns(2).Visible = Not m_ConnectByMac
-                        DataGridViewScan.Columns(1).Visible = m_ConnectByMac
-                        DataGridViewScan.Columns(4).Visible = m_ConnectByMac
-                        DataGridViewScan.Columns(7).Visible = True
+                        DataGridViewScan.Columns(m_ScanGridCols.Bss).Visible = Not m_ConnectByMac
+                        DataGridViewScan.Columns(m_ScanGridCols.Mac).Visible = m_ConnectByMac
+                        DataGridViewScan.Columns(m_ScanGridCols.Channel).Visible = m_ConnectByMac
+                        DataGridViewScan.Columns(m_ScanGridCols.Snr).Visible = True
                         ScanGridSetColor(-1, ConnectColor())
                         ScanGridSetInvalid()
                         ComboBoxScanBand2.Enabled = True
@@ -543,11 +543,11 @@ Partial Public Class FormMain
     Private Sub ConnectSelect(ByVal row As Integer, ByVal updateConnectGrid As Boolean)
         ' Every read cell in the scan row must hold a value, because each one is converted with
         ' ToString.
-        m_CommandBand = DataGridViewScan.Rows(row).Cells(0).Value.ToString
-        m_CommandChannel = DataGridViewScan.Rows(row).Cells(4).Value.ToString
-        m_CommandMac = DataGridViewScan.Rows(row).Cells(1).Value.ToString
-        m_CommandSsid = DataGridViewScan.Rows(row).Cells(3).Value.ToString
-        m_CommandSecurity = DataGridViewScan.Rows(row).Cells(5).Value.ToString
+        m_CommandBand = DataGridViewScan.Rows(row).Cells(m_ScanGridCols.Band).Value.ToString
+        m_CommandChannel = DataGridViewScan.Rows(row).Cells(m_ScanGridCols.Channel).Value.ToString
+        m_CommandMac = DataGridViewScan.Rows(row).Cells(m_ScanGridCols.Mac).Value.ToString
+        m_CommandSsid = DataGridViewScan.Rows(row).Cells(m_ScanGridCols.Ssid).Value.ToString
+        m_CommandSecurity = DataGridViewScan.Rows(row).Cells(m_ScanGridCols.Security).Value.ToString
         If m_CommandSecurity = "private" Then
             Dim index As Integer
             ' A private network with an empty SSID has its saved password looked up by MAC.
@@ -569,13 +569,13 @@ Partial Public Class FormMain
         ' selected in the scan grid.
         If updateConnectGrid Then
             With DataGridViewConnect.Rows(0)
-                .Cells(1).Value = m_CommandBand
-                .Cells(4).Value = m_CommandChannel
-                .Cells(2).Value = m_CommandMac
-                .Cells(3).Value = m_CommandSsid
-                DataGridViewConnect.Rows(0).Cells(11).Value = m_CommandSecurity
-                DataGridViewConnect.Columns(5).Visible = (m_CommandSecurity = "private")
-                .Cells(5).Value = m_CommandPassword
+                .Cells(m_ConnectGridCols.Band).Value = m_CommandBand
+                .Cells(m_ConnectGridCols.Channel).Value = m_CommandChannel
+                .Cells(m_ConnectGridCols.Mac).Value = m_CommandMac
+                .Cells(m_ConnectGridCols.Ssid).Value = m_CommandSsid
+                DataGridViewConnect.Rows(0).Cells(m_ConnectGridCols.Security).Value = m_CommandSecurity
+                DataGridViewConnect.Columns(m_ConnectGridCols.Password).Visible = (m_CommandSecurity = "private")
+                .Cells(m_ConnectGridCols.Password).Value = m_CommandPassword
             End With
         End If
         DataGridViewScan.ClearSelection()
@@ -585,7 +585,7 @@ Partial Public Class FormMain
         Dim row As Integer = e.RowIndex
         Dim column As Integer = e.ColumnIndex
         ' Only the password cell, column 5, stays selectable, and only when no search is running.
-        If column <> 5 Or m_Search Then
+        If column <> m_ConnectGridCols.Password Or m_Search Then
             DataGridViewConnect.Rows(0).Cells(column).Selected = False
         End If
     End Sub

@@ -42,7 +42,7 @@ Partial Public Class FormMain
             copyright = copyright.Replace("Copyright", "Copyright " & Chr(169))
             .Items.Insert(0, copyright)
         End With
-        ComboBoxConnectBy.SelectedIndex = 0
+        ComboBoxConnectBy.SelectedIndex = m_ConnectBys.Ssid
         TextBoxConnectTimeout.Text = "10"
         WebBrowserInternet.ScriptErrorsSuppressed = True
         ComboBoxInterface.SelectedIndex = m_Interfaces.Telnet
@@ -51,7 +51,7 @@ Partial Public Class FormMain
         '
         TextBoxNetworkTimeout.Text = "10"
         TextBoxNetworkUrl.Text = "www.google.com"
-        ComboBoxDnsServer.SelectedIndex = 0
+        ComboBoxDnsServer.SelectedIndex = m_DnsServerNames.None
         TextBoxDnsServer.Text = ""
         '
         ComboBoxScanBand2.SelectedIndex = 3
@@ -134,7 +134,7 @@ Partial Public Class FormMain
         DataGridViewConnect.Rows.Clear()
         GridViewAddRow(DataGridViewConnect)
         '
-        m_ConnectByMac = (Me.ComboBoxConnectBy.SelectedIndex = 1)
+        m_ConnectByMac = (Me.ComboBoxConnectBy.SelectedIndex = m_ConnectBys.Mac)
         m_ConnectSecurity = ""
         m_ConnectState = m_ConnectStates.None
         ' Wireless

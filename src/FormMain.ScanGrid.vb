@@ -21,12 +21,12 @@ Partial Public Class FormMain
 
         If m_ConnectByMac = True Then
             For i_Index = 0 To g_Grid.RowCount - 1
-                If g_Grid.Rows(i_Index).Cells(0).Value.ToString = band Then
-                    If g_Grid.Rows(i_Index).Cells(1).Value.ToString = mac Then
+                If g_Grid.Rows(i_Index).Cells(m_ScanGridCols.Band).Value.ToString = band Then
+                    If g_Grid.Rows(i_Index).Cells(m_ScanGridCols.Mac).Value.ToString = mac Then
                         If ssid = "" Then
                             Return i_Index
                         End If
-                        If g_Grid.Rows(i_Index).Cells(3).Value.ToString = ssid Then
+                        If g_Grid.Rows(i_Index).Cells(m_ScanGridCols.Ssid).Value.ToString = ssid Then
                             Return i_Index
                         End If
                         'loops until found or end
@@ -35,9 +35,9 @@ Partial Public Class FormMain
             Next
         Else
             For i_Index = 0 To g_Grid.RowCount - 1
-                If g_Grid.Rows(i_Index).Cells(0).Value.ToString = band Then
-                    If g_Grid.Rows(i_Index).Cells(3).Value.ToString = ssid Then
-                        If g_Grid.Rows(i_Index).Cells(5).Value.ToString = security Then
+                If g_Grid.Rows(i_Index).Cells(m_ScanGridCols.Band).Value.ToString = band Then
+                    If g_Grid.Rows(i_Index).Cells(m_ScanGridCols.Ssid).Value.ToString = ssid Then
+                        If g_Grid.Rows(i_Index).Cells(m_ScanGridCols.Security).Value.ToString = security Then
                             Return i_Index
                         End If
                     End If
@@ -171,7 +171,7 @@ Partial Public Class FormMain
         i_Index = ScanGridFindRow(m_ConnectBand, m_ConnectMac, m_ConnectSsid, m_ConnectSecurity)
         'setup in grid
         If i_Index <> -1 Then
-            c = Me.DataGridViewScan.Rows(i_Index).Cells(11)
+            c = Me.DataGridViewScan.Rows(i_Index).Cells(m_ScanGridCols.Previous)
             c.Value = previous
             c.Style.BackColor = color
             ' Repaints every row so that only the connection row keeps the colour.
@@ -312,7 +312,7 @@ Partial Public Class FormMain
         If m_ConnectByMac = False Then
             With Me.DataGridViewScan
                 For i_Index = 0 To .RowCount - 1
-                    .Rows(i_Index).Cells(2).Value = "0"
+                    .Rows(i_Index).Cells(m_ScanGridCols.Bss).Value = "0"
                 Next
             End With
         End If
@@ -361,15 +361,15 @@ Partial Public Class FormMain
                         If s_Band = scanBand Then
                             'update data
                             With Me.DataGridViewScan.Rows(i_GridRow)
-                                .Cells(6).Value = l_Scan(i_Index).Signal
-                                .Cells(7).Value = l_Scan(i_Index).Snr
-                                .Cells(8).Value = l_Scan(i_Index).Hits.ToString
-                                .Cells(9).Value = FormatTime(i_Age)
+                                .Cells(m_ScanGridCols.Signal).Value = l_Scan(i_Index).Signal
+                                .Cells(m_ScanGridCols.Snr).Value = l_Scan(i_Index).Snr
+                                .Cells(m_ScanGridCols.Hits).Value = l_Scan(i_Index).Hits.ToString
+                                .Cells(m_ScanGridCols.Last).Value = FormatTime(i_Age)
                                 'don't change background, or channel
                                 If l_Scan(i_Index).Trys = 0 Then
-                                    .Cells(10).Value = ""
+                                    .Cells(m_ScanGridCols.Trys).Value = ""
                                 Else
-                                    .Cells(10).Value = l_Scan(i_Index).Trys.ToString
+                                    .Cells(m_ScanGridCols.Trys).Value = l_Scan(i_Index).Trys.ToString
                                 End If
                             End With
                         End If
@@ -400,49 +400,49 @@ Partial Public Class FormMain
                         b_Show = True
                         With Me.DataGridViewScan.Rows(i_GridRow)
                             ' Only the connected band refreshes a row, and only from an entry at
-                            ' least as recent as cell 13 (the newest Last seen). A stale duplicate
+                            ' least as recent as the Time cell (the newest Last seen). A stale duplicate
                             ' cannot set the row back. Signal and SNR are only ever raised, so the
                             ' row shows the strongest merged entry; both cells must hold integer
                             ' text for CInt.
                             If s_Band = scanBand Then
                                 'if datascan mac was seen last -> grid data with the signal and counts
-                                If System.DateTime.Compare(l_Scan(i_Index).Last, CDate(.Cells(13).Value)) >= 0 Then
+                                If System.DateTime.Compare(l_Scan(i_Index).Last, CDate(.Cells(m_ScanGridCols.Time).Value)) >= 0 Then
                                     'seen last or equal - update data
-                                    .Cells(9).Value = FormatTime(i_Age)
-                                    .Cells(13).Value = l_Scan(i_Index).Last
+                                    .Cells(m_ScanGridCols.Last).Value = FormatTime(i_Age)
+                                    .Cells(m_ScanGridCols.Time).Value = l_Scan(i_Index).Last
                                     'update datagrid from datascan if greater signal strength
-                                    If CInt(l_Scan(i_Index).Signal) > CInt(.Cells(6).Value.ToString) Then
-                                        .Cells(6).Value = l_Scan(i_Index).Signal
-                                        .Cells(7).Value = l_Scan(i_Index).Snr
+                                    If CInt(l_Scan(i_Index).Signal) > CInt(.Cells(m_ScanGridCols.Signal).Value.ToString) Then
+                                        .Cells(m_ScanGridCols.Signal).Value = l_Scan(i_Index).Signal
+                                        .Cells(m_ScanGridCols.Snr).Value = l_Scan(i_Index).Snr
                                     End If
                                     ' An empty hits cell counts as 0. Hits and retries only move
                                     ' up, keeping the highest value among merged entries.
-                                    If .Cells(8).Value.ToString = "" Then
+                                    If .Cells(m_ScanGridCols.Hits).Value.ToString = "" Then
                                         i_Hits = 0
                                     Else
-                                        i_Hits = CInt(.Cells(8).Value.ToString)
+                                        i_Hits = CInt(.Cells(m_ScanGridCols.Hits).Value.ToString)
                                     End If
                                     If l_Scan(i_Index).Hits > i_Hits Then
-                                        .Cells(8).Value = l_Scan(i_Index).Hits.ToString
+                                        .Cells(m_ScanGridCols.Hits).Value = l_Scan(i_Index).Hits.ToString
                                     End If
                                     'update in datagrid if greater
                                     If l_Scan(i_Index).Trys > 0 Then
-                                        If .Cells(10).Value.ToString = "" Then
+                                        If .Cells(m_ScanGridCols.Trys).Value.ToString = "" Then
                                             trys = 0
                                         Else
-                                            trys = CInt(.Cells(10).Value.ToString)
+                                            trys = CInt(.Cells(m_ScanGridCols.Trys).Value.ToString)
                                         End If
                                         If l_Scan(i_Index).Trys > trys Then
-                                            .Cells(10).Value = l_Scan(i_Index).Trys.ToString
+                                            .Cells(m_ScanGridCols.Trys).Value = l_Scan(i_Index).Trys.ToString
                                         End If
                                     End If
                                 Else
                                     'last not seen - only update time
-                                    .Cells(9).Value = FormatTime(i_Age)
+                                    .Cells(m_ScanGridCols.Last).Value = FormatTime(i_Age)
                                 End If
                             End If
                             'add scan to grid
-                            .Cells(2).Value = (CInt(.Cells(2).Value) + 1).ToString
+                            .Cells(m_ScanGridCols.Bss).Value = (CInt(.Cells(m_ScanGridCols.Bss).Value) + 1).ToString
                         End With
                     End If
                 End If
@@ -483,7 +483,7 @@ Partial Public Class FormMain
         If m_ConnectByMac = False Then
             With Me.DataGridViewScan
                 For i_Index = .RowCount - 1 To 0 Step -1
-                    If .Rows(i_Index).Cells(2).Value.ToString = "0" Then
+                    If .Rows(i_Index).Cells(m_ScanGridCols.Bss).Value.ToString = "0" Then
                         .Rows.RemoveAt(i_Index)
                     End If
                 Next
@@ -626,17 +626,17 @@ Partial Public Class FormMain
         Me.TextBoxDnsServer.Text = m_DnsServer
         Select Case m_DnsServer
             Case ""
-                Me.ComboBoxDnsServer.SelectedIndex = 0
+                Me.ComboBoxDnsServer.SelectedIndex = m_DnsServerNames.None
                 Me.TextBoxDnsServer.Enabled = False
             Case "8.8.8.8,8.8.4.4"
-                Me.ComboBoxDnsServer.SelectedIndex = 1
+                Me.ComboBoxDnsServer.SelectedIndex = m_DnsServerNames.Google
                 Me.TextBoxDnsServer.Enabled = False
             Case "208.67.222.222,208.67.220.220"
                 Me.ButtonDnsCheck.Visible = True
-                Me.ComboBoxDnsServer.SelectedIndex = 2
+                Me.ComboBoxDnsServer.SelectedIndex = m_DnsServerNames.OpenDns
                 Me.TextBoxDnsServer.Enabled = False
             Case Else
-                Me.ComboBoxDnsServer.SelectedIndex = 3
+                Me.ComboBoxDnsServer.SelectedIndex = m_DnsServerNames.Other
                 Me.TextBoxDnsServer.Enabled = True
         End Select
 

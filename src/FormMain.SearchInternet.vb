@@ -317,7 +317,7 @@ Partial Public Class FormMain
                 Return m_VpnState = m_VpnStates.Installed And m_ProcessRunning
             Case "Options"
                 ' Bold whenever any DNS entry other than the first is chosen.
-                Return ComboBoxDnsServer.SelectedIndex <> 0
+                Return ComboBoxDnsServer.SelectedIndex <> m_DnsServerNames.None
             Case Else
                 Return False
         End Select

@@ -35,7 +35,7 @@ Partial Public Class FormMain
 
   End Class
   Private Enum m_ConnectBys
-    Signal
+    Ssid
     Mac
 
   End Enum

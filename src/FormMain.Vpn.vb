@@ -739,20 +739,20 @@ Partial Public Class FormMain
         Handles ComboBoxDnsServer.SelectedIndexChanged
 
         ' Only user selections act here, so setting the index from code leaves the server text
-        ' alone. Case 2 fills in the servers but leaves the Enabled state as it was.
+        ' alone. OpenDns fills in the servers but leaves the Enabled state as it was.
         If ComboBoxDnsServer.Focused Then
             ButtonDnsCheck.Visible = False
             Select Case ComboBoxDnsServer.SelectedIndex
-                Case 0
+                Case m_DnsServerNames.None
                     TextBoxDnsServer.Text = ""
                     TextBoxDnsServer.Enabled = False
-                Case 1
+                Case m_DnsServerNames.Google
                     TextBoxDnsServer.Text = "8.8.8.8,8.8.4.4"
                     TextBoxDnsServer.Enabled = False
-                Case 2
+                Case m_DnsServerNames.OpenDns
                     ButtonDnsCheck.Visible = True
                     TextBoxDnsServer.Text = "208.67.222.222,208.67.220.220"
-                Case 3
+                Case m_DnsServerNames.Other
                     TextBoxDnsServer.Enabled = True
             End Select
         End If
