@@ -503,7 +503,6 @@ Partial Public Class FormMain
         ' The comparer is built once and then reused. ScanSortLock guards it and is released on
         ' both paths below.
         If IsNothing(m_ScanSort) Then
-            m_ScanSort = New Library.GridViewSortCompare()
             If ScanGridSortGetOrder() = False Then
                 'no sort order - exit
                 Me.DataGridViewScan.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells

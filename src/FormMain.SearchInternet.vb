@@ -207,14 +207,14 @@ Partial Public Class FormMain
     End Sub
 
     '######################################### Search Grid Update #########################################
-    Private Sub SearchUpdateGrid(preview As String, updateTrys As Boolean)
+    Private Sub SearchUpdateGrid(previous As String, updateTrys As Boolean)
         With DataGridViewSearch
             For Each gridRow As DataGridViewRow In .Rows
                 Dim color As Color
                 If gridRow.Index = m_SearchRow Then
                     ' Update Cell Colors
                     color = ConnectColor()
-                    gridRow.Cells(8).Value = preview
+                    gridRow.Cells(8).Value = previous
                     gridRow.Cells(8).Style.BackColor = color
                     gridRow.Cells(9).Value = color
                     If updateTrys Then

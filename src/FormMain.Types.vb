@@ -305,8 +305,6 @@ Partial Public Class FormMain
     sortColumnNames = System.Enum.GetNames(GetType(m_ScanGridCols))
     sortDirectionNames = System.Enum.GetNames(GetType(GridViewSortDirections))
 
-    m_ScanSort = New GridViewSortCompare
-
     For i = 0 To GridViewSort.RowCount - 2
       sortColumn = FindString(sortColumnNames, GridViewSort.Rows(i).Cells(0).Value.ToString)
       sortDirection = FindString(sortDirectionNames, GridViewSort.Rows(i).Cells(1).Value.ToString)
