@@ -41,11 +41,11 @@ Public Class LoginTests
 
     <Fact>
     Public Sub WrongPasswordEndsInLogoffOverEachInterface()
-        For Each face As String In {"Telnet", "Api"}
-            FormRunner.WriteSettings("127.0.0.1", True, "Password=wrong", "[Settings]", "Interface=" & face)
+        For Each interfaceName As String In {"Telnet", "Api"}
+            FormRunner.WriteSettings("127.0.0.1", True, "Password=wrong", "[Settings]", "Interface=" & interfaceName)
             Using runner As New FormRunner
                 Assert.True(runner.WaitFor(Function() runner.LogText.Contains("Logoff")), runner.LogText)
-                Assert.Contains(face & " - Login - ", runner.OnUi(Function() runner.Form.ToolStripStatusLabelStatus.Text))
+                Assert.Contains(interfaceName & " - Login - ", runner.OnUi(Function() runner.Form.ToolStripStatusLabelStatus.Text))
                 Assert.Equal("Login", runner.OnUi(Function() runner.Form.ButtonLogin.Text))
             End Using
         Next

@@ -13,13 +13,13 @@ Public Class OptionsTests
     ''' DNS, recommended settings, Tx power and the wireless MAC, each set from the Options tab and
     ''' read back from the router.
     ''' </summary>
-    Private Sub OptionsSetAndReadBack(address As String, face As String)
+    Private Sub OptionsSetAndReadBack(address As String, interfaceName As String)
         Dim router As New Router
         router.Menus("ip dns")(0)("servers") = "208.67.222.222,208.67.220.220"
         router.Wireless("distance") = "indoors"
         Dim server As Server = FormRunner.StartRouter(address, router)
         Try
-            FormRunner.WriteSettings(address, True, "[Scan]", "Duration=1", "[Settings]", "Interface=" & face)
+            FormRunner.WriteSettings(address, True, "[Scan]", "Duration=1", "[Settings]", "Interface=" & interfaceName)
             Using runner As New FormRunner
                 With runner.Form
                     Assert.True(runner.WaitFor(Function() .ButtonLogin.Text = "Logout" And .ComboBoxDnsServer.SelectedIndex = 2), runner.LogText)
@@ -77,10 +77,10 @@ Public Class OptionsTests
     ''' <summary>
     ''' Details logs the polling, Pause drops lines and System fetches the router's log.
     ''' </summary>
-    Private Sub LogDetailsPauseAndSystem(address As String, face As String)
+    Private Sub LogDetailsPauseAndSystem(address As String, interfaceName As String)
         Dim server As Server = FormRunner.StartRouter(address)
         Try
-            FormRunner.WriteSettings(address, True, "[Scan]", "Duration=1", "[Settings]", "Interface=" & face, "Debug=False")
+            FormRunner.WriteSettings(address, True, "[Scan]", "Duration=1", "[Settings]", "Interface=" & interfaceName, "Debug=False")
             Using runner As New FormRunner
                 With runner.Form
                     Assert.True(runner.WaitFor(Function() .ButtonLogin.Text = "Logout" And .DataGridViewScan.RowCount > 0), runner.LogText)
