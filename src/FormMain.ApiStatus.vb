@@ -768,7 +768,8 @@ Partial Public Class FormMain
     Private Sub ScanGridSetInvalid()
         With DataGridViewScan
             For row As Integer = 0 To .RowCount - 1
-                ' The Last column holds the age since each row was last seen, and it is blanked here.
+                ' The Last column holds the age since each row was last seen, and it is blanked
+                ' here.
                 .Rows(row).Cells(m_ScanGridCols.Last).Value = ""
             Next
         End With
@@ -815,8 +816,8 @@ Partial Public Class FormMain
                 Library.GridViewSetText(.Cells(m_ScanGridCols.Signal), data.Signal, DataGridViewContentAlignment.MiddleRight)
                 Library.GridViewSetText(.Cells(m_ScanGridCols.Snr), data.Snr, DataGridViewContentAlignment.MiddleRight)
                 Library.GridViewSetText(.Cells(m_ScanGridCols.Hits), data.Hits.ToString, DataGridViewContentAlignment.MiddleRight)
-                ' The age is measured against m_ScanTime. The Time column keeps that raw time for later
-                ' age updates.
+                ' The age is measured against m_ScanTime. The Time column keeps that raw time for
+                ' later age updates.
                 Library.GridViewSetText(.Cells(m_ScanGridCols.Last), FormatTime(data.Last, m_ScanTime), DataGridViewContentAlignment.MiddleRight)
                 Library.GridViewSetText(.Cells(m_ScanGridCols.Trys), "", DataGridViewContentAlignment.MiddleRight)
                 .Cells(m_ScanGridCols.Time).Value = m_ScanTime

@@ -400,10 +400,10 @@ Partial Public Class FormMain
                         b_Show = True
                         With Me.DataGridViewScan.Rows(i_GridRow)
                             ' Only the connected band refreshes a row, and only from an entry at
-                            ' least as recent as the Time cell (the newest Last seen). A stale duplicate
-                            ' cannot set the row back. Signal and SNR are only ever raised, so the
-                            ' row shows the strongest merged entry; both cells must hold integer
-                            ' text for CInt.
+                            ' least as recent as the Time cell (the newest Last seen). A stale
+                            ' duplicate cannot set the row back. Signal and SNR are only ever
+                            ' raised, so the row shows the strongest merged entry; both cells must
+                            ' hold integer text for CInt.
                             If s_Band = scanBand Then
                                 'if datascan mac was seen last -> grid data with the signal and counts
                                 If System.DateTime.Compare(l_Scan(i_Index).Last, CDate(.Cells(m_ScanGridCols.Time).Value)) >= 0 Then
